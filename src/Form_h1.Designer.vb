@@ -75,6 +75,9 @@ Partial Class Form_h1
         Me.NumericUpDown15 = New System.Windows.Forms.NumericUpDown()
         Me.Label25 = New System.Windows.Forms.Label()
         Me.NumericUpDown16 = New System.Windows.Forms.NumericUpDown()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Button3 = New System.Windows.Forms.Button()
+        Me.Button2 = New System.Windows.Forms.Button()
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -301,7 +304,7 @@ Partial Class Form_h1
         Me.Label9.AutoSize = True
         Me.Label9.Location = New System.Drawing.Point(10, 58)
         Me.Label9.Name = "Label9"
-        Me.Label9.Text = "Broj potrošača (ES)"
+        Me.Label9.Text = "Broj potrošača / proizvođača"
         Me.Label9.TabIndex = 19
         '
         'NumericUpDown4
@@ -317,7 +320,7 @@ Partial Class Form_h1
         Me.Label10.AutoSize = True
         Me.Label10.Location = New System.Drawing.Point(10, 87)
         Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Industrijski protok (l/s)"
+        Me.Label10.Text = "Srednji protok ind. voda (l/s)"
         Me.Label10.TabIndex = 21
         '
         'NumericUpDown5
@@ -592,20 +595,47 @@ Partial Class Form_h1
         Me.NumericUpDown16.Size = New System.Drawing.Size(150, 22)
         Me.NumericUpDown16.TabIndex = 52
         '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(12, 575)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(110, 35)
+        Me.Button1.Text = "<< Natrag"
+        Me.Button1.UseVisualStyleBackColor = True
+        Me.Button1.TabIndex = 53
+        '
+        'Button3
+        '
+        Me.Button3.Location = New System.Drawing.Point(556, 575)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(200, 35)
+        Me.Button3.Text = "Spremi podatke dionice"
+        Me.Button3.UseVisualStyleBackColor = True
+        Me.Button3.TabIndex = 54
+        '
+        'Button2
+        '
+        Me.Button2.Location = New System.Drawing.Point(866, 575)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(110, 35)
+        Me.Button2.Text = "Dalje >>"
+        Me.Button2.UseVisualStyleBackColor = True
+        Me.Button2.TabIndex = 55
+        '
         'ColumnHeader1
         '
         Me.ColumnHeader1.Text = "Br."
-        Me.ColumnHeader1.Width = 50
+        Me.ColumnHeader1.Width = 40
         '
         'ColumnHeader2
         '
         Me.ColumnHeader2.Text = "Početno okno"
-        Me.ColumnHeader2.Width = 120
+        Me.ColumnHeader2.Width = 115
         '
         'ColumnHeader3
         '
         Me.ColumnHeader3.Text = "Završno okno"
-        Me.ColumnHeader3.Width = 120
+        Me.ColumnHeader3.Width = 115
         '
         'Form_h1
         '
@@ -623,6 +653,9 @@ Partial Class Form_h1
         Me.Controls.Add(Me.Label7)
         Me.Controls.Add(Me.Label31)
         Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.Button2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -704,6 +737,9 @@ Partial Class Form_h1
     Friend WithEvents NumericUpDown15 As NumericUpDown
     Friend WithEvents Label25 As Label
     Friend WithEvents NumericUpDown16 As NumericUpDown
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Button3 As Button
+    Friend WithEvents Button2 As Button
     Friend WithEvents ColumnHeader1 As ColumnHeader
     Friend WithEvents ColumnHeader2 As ColumnHeader
     Friend WithEvents ColumnHeader3 As ColumnHeader

@@ -377,18 +377,25 @@ Partial Module Module1_h
         End While
 
         Dim KOJI_BRPT As String = ""
-        For i As Integer = 0 To LISTA_IMENA.Count - 1
-            For i1 As Integer = 0 To BROJ_DRUGI_list.Count - 1
-                ' The test uses the first root's name only, so TextBox1–3 always show the first
-                ' root channel found.
-                If BROJ_DRUGI_list.Item(0) = LISTA_IMENA(i) Then
-                    frm_H.TextBox1.Text = LISTA_BROJEVA(i)
-                    frm_H.TextBox2.Text = LISTA_IMENA(i)
-                    frm_H.TextBox3.Text = LISTA_TIPA(i)
-                    KOJI_BRPT = LISTA_IMENA(i)
+        ' TextBox1–3 and the pipe list always show the first root channel found.
+        KOJI_BRPT = BROJ_DRUGI_list.Item(0)
+        prikazi_kanal(KOJI_BRPT)
 
-                End If
-            Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows the channel named KOJI_BRPT on step 2: its number, name and type in TextBox1–3, its
+    ''' pipes in ListView1, and pipe 1 selected.
+    ''' </summary>
+    Public Sub prikazi_kanal(KOJI_BRPT As String)
+
+        On Error Resume Next
+        For i As Integer = 0 To LISTA_IMENA.Count - 1
+            If KOJI_BRPT = LISTA_IMENA(i) Then
+                frm_H.TextBox1.Text = LISTA_BROJEVA(i)
+                frm_H.TextBox2.Text = LISTA_IMENA(i)
+                frm_H.TextBox3.Text = LISTA_TIPA(i)
+            End If
         Next
 
 
@@ -411,6 +418,8 @@ Partial Module Module1_h
                         li1 = frm_H.ListView1.Items.Add(dei1.ToString)
                         li1.SubItems.Add(LISTA_IMENA_OKNA.Item(i1))
                         li1.SubItems.Add(LISTA_IMENA_OKNA.Item(i1 + 1))
+                        ' The row keeps the index of its first manhole in LISTA_TOCAKA_OKNA.
+                        li1.Tag = i1
                     End If
                 End If
             End If
@@ -419,6 +428,15 @@ Partial Module Module1_h
         ' Pipe 1 is selected, and it is turned into a 0-based row index below for the orange
         ' highlight after all rows are reset.
         frm_H.TextBox4.Text = "1"
+        odaberi_cijev()
+
+    End Sub
+
+    ''' <summary>
+    ''' Marks the pipe numbered in TextBox4 orange, shows its identifier in Label31 and loads its
+    ''' surface values into the controls.
+    ''' </summary>
+    Public Sub odaberi_cijev()
 
         On Error Resume Next
 

@@ -1,4 +1,5 @@
 Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.Geometry
 Imports PriviTra
 
 ''' <summary>Job 3: step 2 read from the drawing by puni_formu1.</summary>
@@ -60,6 +61,110 @@ Public Class KorakDvaTests
         Assert.Contains("T4771", poruka)
         Assert.Equal(0, Module1_h.frm_H.TreeView1.Nodes.Count)
         Assert.Equal(prije, ModelSpace().Count)
+    End Sub
+
+    Private Shared Function Markeri() As List(Of Polyline)
+        Return ModelSpace().OfType(Of Polyline)().Where(Function(p) p.GetXDataForApplication("ElneVo_DIONICA") IsNot Nothing).ToList()
+    End Function
+
+    ''' <summary>Job 4: choosing a pipe marks it, and only it, in the drawing.</summary>
+    <Fact>
+    Sub OdabirCijevi_OznacavaSamoNju()
+        DvaKanala()
+        Module1_h.puni_formu1()
+        Dim f = Module1_h.frm_H
+        f.Show()
+        Try
+            f.ListView1.Items(0).Selected = True
+            f.ListView1.Items(1).Selected = True
+            Assert.Equal("2", f.TextBox4.Text)
+            Assert.Equal("C2", f.Label31.Text)
+            Assert.Equal(Drawing.Color.Orange, f.ListView1.Items(1).SubItems(0).BackColor)
+            Dim marker = Markeri().Single()
+            Assert.Equal({50.0, 0, 100, 0}, {marker.GetPoint2dAt(0).X, marker.GetPoint2dAt(0).Y, marker.GetPoint2dAt(1).X, marker.GetPoint2dAt(1).Y})
+        Finally
+            f.Button1.PerformClick()
+        End Try
+        Assert.Empty(Markeri())
+        Module1_h.frm_HP.Hide()
+    End Sub
+
+    ''' <summary>Job 5: surface values saved for a pipe come back from its XData.</summary>
+    <Fact>
+    Sub SpremanjePovrsina_VracaSeIzXDataCijevi()
+        DvaKanala()
+        Module1_h.puni_formu1()
+        Dim f = Module1_h.frm_H
+        f.Show()
+        Try
+            f.ListView1.Items(1).Selected = True
+            f.NumericUpDown4.Value = 321
+            f.ComboBox1.Text = "Beton"
+            f.NumericUpDown12.Value = 2.5D
+            f.NumericUpDown15.Value = 1.75D
+            f.Button3.PerformClick()
+            Dim polja = Module1_h.GET_ESSxHIDRO("C2").Replace(",", ".").Split(";"c)
+            Assert.Equal(18, polja.Length)
+            Assert.Equal({"321", "Beton", "2.5", "1.75"}, {polja(1), polja(3), CDbl(Val(polja(5))).ToString(Globalization.CultureInfo.InvariantCulture), CDbl(Val(polja(16))).ToString(Globalization.CultureInfo.InvariantCulture)})
+            Assert.Equal(POVRSINE_C1, Module1_h.GET_ESSxHIDRO("C1"))
+            f.ListView1.Items(0).Selected = True
+            Assert.Equal(250D, f.NumericUpDown4.Value)
+            f.ListView1.Items(1).Selected = True
+            Assert.Equal({321D, 2.5D}, {f.NumericUpDown4.Value, f.NumericUpDown12.Value})
+            Assert.Equal("Beton", f.ComboBox1.Text)
+        Finally
+            f.Hide()
+        End Try
+    End Sub
+
+    ''' <summary>Choosing a channel shows its number, name, type and pipes.</summary>
+    <Fact>
+    Sub OdabirKanala_PrikazujeNjegoveCijevi()
+        DvaKanala()
+        Module1_h.puni_formu1()
+        Dim f = Module1_h.frm_H
+        f.Show()
+        Try
+            f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0)
+            Assert.Equal({"2", "Kanal_2"}, {f.TextBox1.Text, f.TextBox2.Text})
+            Assert.Equal({"1", "RO-2", "RO-4"}, f.ListView1.Items.Cast(Of ListViewItem).Single().SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray())
+            Assert.Equal("C3", f.Label31.Text)
+        Finally
+            f.Hide()
+        End Try
+    End Sub
+
+    ''' <summary>Step 2's next button: the NOD_* lists of a three-level tree, then step 3.</summary>
+    <Fact>
+    Sub Dalje_PuniNodListeIzStabla()
+        NoviCrtez()
+        Registar("1;2;3")
+        Kanal("1", "R1;C1;R2")
+        Kanal("2", "R2;C2;R3")
+        Kanal("3", "R3;C3;R4")
+        Okno("R1", "RO-1", "1", 0, 0)
+        Okno("R2", "RO-2", "1", 50, 0)
+        Okno("R3", "RO-3", "2", 50, 40)
+        Okno("R4", "RO-4", "3", 90, 40)
+        Cijev("C1", "1", New Point3d(0, 0, 0), New Point3d(50, 0, 0), "PVC", "250", "5", "0")
+        Cijev("C2", "2", New Point3d(50, 40, 0), New Point3d(50, 0, 0), "PVC", "250", "5", "0")
+        Cijev("C3", "3", New Point3d(90, 40, 0), New Point3d(50, 40, 0), "PVC", "250", "5", "0")
+        KomandaTests.PokreniKomandu()
+        Module1_h.frm_HP.Button2.PerformClick()
+        Module1_h.frm_H.Button2.PerformClick()
+        Try
+            Assert.Equal({"Kanal_1"}, Module1_h.nod_root1.ToArray())
+            Assert.Equal({"Kanal_1", "Kanal_2", "Kanal_3"}, Module1_h.NOD_ime.ToArray())
+            Assert.Equal({"Kanal_1", "Kanal_1", "Kanal_1"}, Module1_h.NOD_ROOT.ToArray())
+            Assert.Equal({"Kanal_1", "Kanal_1\Kanal_2", "Kanal_1\Kanal_2\Kanal_3"}, Module1_h.NOD_STRING.ToArray())
+            Assert.Equal({"0", "1", "2"}, Module1_h.NOD_LEVEL.ToArray())
+            Assert.False(Module1_h.frm_H.Visible)
+            Assert.True(Application.OpenForms.OfType(Of Form2)().Single().Visible)
+        Finally
+            For Each f In Application.OpenForms.OfType(Of Form2)().ToList()
+                f.Close()
+            Next
+        End Try
     End Sub
 
 End Class
