@@ -42,10 +42,10 @@ Public Class Form_pos
             ' 1 means use the population count (NumericUpDown5) and 0 means use the density
             ' (NumericUpDown1). Both values are stored below either way, so the flag alone decides
             ' which one applies.
-            If RadioButton2.Checked = True Then BROJ_STAN_IDENT = 1 Else : BROJ_STAN_IDENT = 0
+            If RadioButton2.Checked = True Then BROJ_STAN_IDENT = 1 Else BROJ_STAN_IDENT = 0
             ' 1 means infiltration as a percentage (NumericUpDown10) and 0 means the per-hectare
             ' rate (NumericUpDown4). Both values are stored regardless.
-            If RadioButton4.Checked = True Then POSTOTAK_TUDE_VODE_IDENT = 1 Else : POSTOTAK_TUDE_VODE_IDENT = 0
+            If RadioButton4.Checked = True Then POSTOTAK_TUDE_VODE_IDENT = 1 Else POSTOTAK_TUDE_VODE_IDENT = 0
             H_POSTOTAK_TUDE_VODE = NumericUpDown10.Value
             H_BROJ_STANOVNIKA = NumericUpDown5.Value
             H_GUSTOCA_ST = NumericUpDown1.Value

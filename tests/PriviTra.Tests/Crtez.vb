@@ -12,12 +12,12 @@ Module Crtez
 
     Public Const POVRSINE_C1 As String = "1;250;0.5;Asfalt;0.9;1.25;0;Trava;0.4;0.5;0;Krov;1;0.25;0;napomena;2.5;0"
 
-    ''' <summary>A fresh active drawing, with translations "T0" … "T477" in place.</summary>
+    Public Const POVRSINA_1HA As String = "0;0;0;Asfalt;0.9;1;0;Trava;0.4;0;0;Krov;1;0;0;;0;0"
+
+    ''' <summary>A fresh active drawing, with the shipped translations in place.</summary>
     Function NoviCrtez() As Database
         PriviTra.Module1_h.Lista_Prijevod_Hidraulika.Clear()
-        For i = 0 To 477
-            PriviTra.Module1_h.Lista_Prijevod_Hidraulika.Add("T" & i)
-        Next
+        PriviTra.Module1_h.Lista_Prijevod_Hidraulika.AddRange(IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Prijevod_Hidraulika.txt")))
         Return Application.DocumentManager.Add("").Database
     End Function
 
@@ -75,8 +75,14 @@ Module Crtez
         Return Dodaj(New Line(od, doo) With {.Layer = "ESS_KANAL_" & kanal}, polja, {id, id})
     End Function
 
+    Function Tekst(sadrzaj As String, ParamArray podaci As String()()) As DBText
+        Dim t As New DBText With {.TextString = sadrzaj, .Layer = "ESS_KANAL_1"}
+        Dodaj(t, podaci)
+        Return t
+    End Function
+
     ''' <summary>Channel 1 (R1–C1–R2–C2–R3 along X) and channel 2 (R2–C3–R4) hanging under it at R2.</summary>
-    Sub DvaKanala()
+    Sub DvaKanala(Optional materijalC1 As String = "PVC", Optional povrsineC2 As String = POVRSINA_1HA)
         NoviCrtez()
         Registar("1;2")
         Kanal("1", "R1;C1;R2;C2;R3")
@@ -85,9 +91,9 @@ Module Crtez
         Okno("R2", "RO-2", "1", 50, 0)
         Okno("R3", "RO-3", "1", 100, 0)
         Okno("R4", "RO-4", "2", 50, 40)
-        Cijev("C1", "1", New Point3d(0, 0, 0), New Point3d(50, 0, 0), "PVC", "250", "5", POVRSINE_C1)
-        Cijev("C2", "1", New Point3d(50, 0, 0), New Point3d(100, 0, 0), "PVC", "250", "5", "0")
-        Cijev("C3", "2", New Point3d(50, 40, 0), New Point3d(50, 0, 0), "PVC", "200", "10", "0")
+        Cijev("C1", "1", New Point3d(0, 0, 0), New Point3d(50, 0, 0), materijalC1, "250", "5", POVRSINE_C1, "7.3")
+        Cijev("C2", "1", New Point3d(50, 0, 0), New Point3d(100, 0, 0), "PVC", "250", "5", povrsineC2, "5.9")
+        Cijev("C3", "2", New Point3d(50, 40, 0), New Point3d(50, 0, 0), "PE", "200", "10", POVRSINA_1HA, "7.7", "OD")
     End Sub
 
     Function ModelSpace() As List(Of Entity)
@@ -100,6 +106,25 @@ Module Crtez
             Next
         End Using
         Return sve
+    End Function
+
+    ''' <summary>Runs akcija while a timer closes every "ElneVo - Upozorenje" box; returns their texts.</summary>
+    Function UzPoruke(akcija As Action) As List(Of String)
+        Dim poruke As New List(Of String)
+        Using zatvori As New Timer With {.Interval = 200}
+            AddHandler zatvori.Tick, Sub()
+                                         For Each okvir As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                             If okvir.Text = "ElneVo - Upozorenje" Then
+                                                 ' Mono's message box keeps its text in a field, not in a control.
+                                                 poruke.Add(String.Join("|", okvir.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(p) TryCast(p.GetValue(okvir), String))))
+                                                 okvir.Close()
+                                             End If
+                                         Next
+                                     End Sub
+            zatvori.Start()
+            akcija()
+        End Using
+        Return poruke
     End Function
 
 End Module

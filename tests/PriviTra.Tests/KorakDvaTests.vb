@@ -43,22 +43,9 @@ Public Class KorakDvaTests
         Okno("R1", "RO-1", "1", 0, 0)
         Okno("R2", "RO-2", "1", 50, 0)
         Dim prije = ModelSpace().Count
-        Dim poruka As String = Nothing
-        Using zatvori As New Timer With {.Interval = 200}
-            AddHandler zatvori.Tick, Sub()
-                                         For Each okvir As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                             If okvir.Text = "ElneVo - Upozorenje" Then
-                                                 ' Mono's message box keeps its text in a field, not in a control.
-                                                 poruka = String.Join("|", okvir.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(p) TryCast(p.GetValue(okvir), String)))
-                                                 okvir.Close()
-                                             End If
-                                         Next
-                                     End Sub
-            zatvori.Start()
-            Module1_h.puni_formu1()
-        End Using
+        Dim poruke = UzPoruke(Sub() Module1_h.puni_formu1())
 
-        Assert.Contains("T4771", poruka)
+        Assert.Contains(Module1_h.Lista_Prijevod_Hidraulika(477) & "1", poruke.Single())
         Assert.Equal(0, Module1_h.frm_H.TreeView1.Nodes.Count)
         Assert.Equal(prije, ModelSpace().Count)
     End Sub
