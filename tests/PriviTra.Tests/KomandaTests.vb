@@ -15,14 +15,12 @@ Public Class KomandaTests
         NoviCrtez()
         PokreniKomandu()
         Dim f = Module1_h.frm_HP
-        Try
-            Assert.True(f.Visible)
-            Assert.Equal(478, Module1_h.Lista_Prijevod_Hidraulika.Count)
-            Assert.Equal("HIDRAULIKA I RELACIJE (1/3)", Module1_h.Lista_Prijevod_Hidraulika(22))
-            Assert.Equal({Module1_h.Lista_Prijevod_Hidraulika(22), "Zatvori", "Dalje >>"}, {f.Text, f.Button1.Text, f.Button2.Text})
-        Finally
-            f.Hide()
-        End Try
+        Assert.True(f.Visible)
+        Assert.Equal(478, Module1_h.Lista_Prijevod_Hidraulika.Count)
+        Assert.Equal("HIDRAULIKA I RELACIJE (1/3)", Module1_h.Lista_Prijevod_Hidraulika(22))
+        Assert.Equal({Module1_h.Lista_Prijevod_Hidraulika(22), "Zatvori", "Dalje >>"}, {f.Text, f.Button1.Text, f.Button2.Text})
+        f.Button1.PerformClick()
+        Assert.False(f.Visible)
     End Sub
 
     <Fact>
