@@ -115,20 +115,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Sub New(target As DBObject)
             Me.Target = target
         End Sub
-
-        Public ReadOnly Property IsNull As Boolean
-            Get
-                Return Target Is Nothing
-            End Get
-        End Property
-
-        Public Shared Operator =(a As ObjectId, b As ObjectId) As Boolean
-            Return a.Target Is b.Target
-        End Operator
-
-        Public Shared Operator <>(a As ObjectId, b As ObjectId) As Boolean
-            Return a.Target IsNot b.Target
-        End Operator
     End Structure
 
     Public Class ObjectIdCollection

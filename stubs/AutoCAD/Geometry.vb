@@ -18,10 +18,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function Convert2d(plane As Plane) As Point2d
             Return New Point2d(X - plane.Origin.X, Y - plane.Origin.Y)
         End Function
-
-        Public Overrides Function ToString() As String
-            Return "(" & X & "," & Y & "," & Z & ")"
-        End Function
     End Structure
 
     Public Structure Point2d
@@ -48,11 +44,9 @@ Namespace Autodesk.AutoCAD.Geometry
 
     Public Class Plane
         Public ReadOnly Property Origin As Point3d
-        Public ReadOnly Property Normal As Vector3d
 
         Public Sub New(origin As Point3d, normal As Vector3d)
             Me.Origin = origin
-            Me.Normal = normal
         End Sub
     End Class
 
