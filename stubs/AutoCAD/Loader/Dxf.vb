@@ -50,10 +50,7 @@ Module Dxf
 
     Private Function Build(kind As String, group As List(Of KeyValuePair(Of Integer, String))) As Entity
         Dim own = group.TakeWhile(Function(g) g.Key <> 1001).ToList()
-        Dim num = Function(code As Integer, fallback As Double) As Double
-                      Dim found = own.FindIndex(Function(g) g.Key = code)
-                      Return If(found < 0, fallback, Double.Parse(own(found).Value, Inv))
-                  End Function
+        Dim num = Function(code As Integer, fallback As Double) Number(own, code, fallback)
         Dim str = Function(code As Integer) As String
                       Dim found = own.FindIndex(Function(g) g.Key = code)
                       Return If(found < 0, "", own(found).Value)
@@ -73,15 +70,11 @@ Module Dxf
                     .VerticalMode = CType(num(73, 0), TextVerticalMode)}
             Case "LWPOLYLINE"
                 Dim poly As New Polyline With {.Closed = (CInt(num(70, 0)) And 1) = 1, .Elevation = num(38, 0)}
-                For Each p In own.Where(Function(g) g.Key = 10)
-                    Dim at = own.IndexOf(p)
+                For at = 0 To own.Count - 1
+                    If own(at).Key <> 10 Then Continue For
                     Dim nextVertex = own.FindIndex(at + 1, Function(g) g.Key = 10)
                     Dim vertex = own.GetRange(at, If(nextVertex < 0, own.Count, nextVertex) - at)
-                    Dim value = Function(code As Integer) As Double
-                                    Dim found = vertex.FindIndex(Function(g) g.Key = code)
-                                    Return If(found < 0, 0, Double.Parse(vertex(found).Value, Inv))
-                                End Function
-                    poly.AddVertexAt(poly.NumberOfVertices, New Point2d(value(10), value(20)), 0, value(40), value(41))
+                    poly.AddVertexAt(poly.NumberOfVertices, New Point2d(Number(vertex, 10, 0), Number(vertex, 20, 0)), 0, Number(vertex, 40, 0), Number(vertex, 41, 0))
                 Next
                 ent = poly
             Case Else
@@ -91,6 +84,12 @@ Module Dxf
         ent.ColorIndex = CInt(num(62, 256))
         ent.Visible = num(60, 0) = 0
         Return ent
+    End Function
+
+    ''' <summary>The first value of the group code in the pairs, or the fallback.</summary>
+    Private Function Number(pairs As List(Of KeyValuePair(Of Integer, String)), code As Integer, fallback As Double) As Double
+        Dim found = pairs.FindIndex(Function(g) g.Key = code)
+        Return If(found < 0, fallback, Double.Parse(pairs(found).Value, Inv))
     End Function
 
     Sub Write(path As String, db As Database)
