@@ -10,7 +10,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Enum OpenMode
         ForRead = 0
         ForWrite = 1
-        ForNotify = 2
     End Enum
 
     Public Enum DxfCode
@@ -21,8 +20,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ExtendedDataAsciiString = 1000
         ExtendedDataRegAppName = 1001
         ExtendedDataAppId = 1001
-        ExtendedDataReal = 1040
-        ExtendedDataInteger16 = 1070
     End Enum
 
     Public Enum TextHorizontalMode
@@ -32,10 +29,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Enum
 
     Public Enum TextVerticalMode
-        TextBase = 0
         TextBottom = 1
         TextVerticalMid = 2
-        TextTop = 3
     End Enum
 
     Public Structure TypedValue
@@ -49,7 +44,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Structure
 
     Public Class ResultBuffer
-        Implements IEnumerable, IDisposable
+        Implements IEnumerable
 
         Private ReadOnly items As New List(Of TypedValue)
 
@@ -72,9 +67,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class ResultBufferEnumerator
@@ -240,9 +232,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         Public Property StartPoint As Point3d
         Public Property EndPoint As Point3d
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(pointer1 As Point3d, pointer2 As Point3d)
             StartPoint = pointer1

@@ -10,13 +10,11 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Enum PromptStatus
         [Error] = -5001
         Cancel = -5002
-        None = 5000
         OK = 5100
     End Enum
 
     Public Enum SamplerStatus
         OK = 0
-        NoChange = 1
         Cancel = 2
     End Enum
 

@@ -29,15 +29,9 @@ Namespace Autodesk.AutoCAD.Geometry
     End Structure
 
     Public Structure Vector3d
-        Public ReadOnly X As Double, Y As Double, Z As Double
-
-        Public Sub New(x As Double, y As Double, z As Double)
-            Me.X = x : Me.Y = y : Me.Z = z
-        End Sub
-
         Public Shared ReadOnly Property ZAxis As Vector3d
             Get
-                Return New Vector3d(0, 0, 1)
+                Return New Vector3d()
             End Get
         End Property
     End Structure

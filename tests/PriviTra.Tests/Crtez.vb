@@ -5,8 +5,10 @@ Imports Autodesk.AutoCAD.Geometry
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Builds small drawings in the stand-in's active document, in the shape that Module1_h reads
-''' (../shared/PLAN.md): channel register, channels, manholes and pipes.
+''' Builds small drawings in the stand-in's active document, in the shape that Module1_h reads:
+''' a register circle (ElneVo_KANAL: the channel numbers), a circle per channel (ElneVo_KANAL&lt;n&gt;:
+''' its path of manholes R… and pipes C…), ESSO_RO manhole blocks and pipe lines on the layer
+''' ESS_KANAL_&lt;n&gt;, each with ElneVo XData and an application named by its own id.
 ''' </summary>
 Module Crtez
 

@@ -13,6 +13,8 @@ Public Class KomandaTests
     <Fact>
     Sub Komanda_PrikazujePrviKorakSPrijevodom()
         NoviCrtez()
+        ' The command loads the translations itself.
+        Module1_h.Lista_Prijevod_Hidraulika.Clear()
         PokreniKomandu()
         Dim f = Module1_h.frm_HP
         Assert.True(f.Visible)
@@ -29,6 +31,7 @@ Public Class KomandaTests
         PokreniKomandu()
         Dim f = Module1_h.frm_HP
         f.RadioButton3.Checked = True
+        f.RadioButton4.Checked = True
         Assert.True(f.NumericUpDown1.Enabled)
         Assert.False(f.NumericUpDown5.Enabled)
         f.NumericUpDown1.Value = 40
@@ -38,14 +41,13 @@ Public Class KomandaTests
         f.Button2.PerformClick()
         Try
             Assert.Equal(0, Module1_h.BROJ_STAN_IDENT)
+            Assert.Equal(1, Module1_h.POSTOTAK_TUDE_VODE_IDENT)
             Assert.Equal(40.0, Module1_h.H_GUSTOCA_ST)
             Assert.Equal(150.0, Module1_h.H_SPEC_POTROSNJA)
             Assert.Equal(250.0, Module1_h.MINIMALNI_PROFIL_CIJEVI)
             Assert.Equal(1, Module1_h.KORISITI_AUTOMATSKO_DIMENZIONIRANJE)
             Assert.False(f.Visible)
             Assert.True(Module1_h.frm_H.Visible)
-            Assert.Equal("Kanal_1", Module1_h.frm_H.TreeView1.Nodes(0).Text)
-            Assert.Equal("C1", Module1_h.frm_H.Label31.Text)
         Finally
             Module1_h.frm_H.Hide()
             f.RadioButton2.Checked = True

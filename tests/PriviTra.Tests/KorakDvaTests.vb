@@ -35,26 +35,29 @@ Public Class KorakDvaTests
     End Sub
 
     <Fact>
-    Sub PuniFormu1_NeispravanPutKanala_UpozoravaINeMijenjaCrtez()
+    Sub PuniFormu1_NeispravanPutKanala_UpozoravaIStajeNaNjemu()
         NoviCrtez()
-        Registar("1")
-        Kanal("1", "R1;R2;C1")
-        Postavke("1", "Kanal_1", "0")
+        Registar("1;2")
+        Kanal("1", "R1;C1;R2")
+        Kanal("2", "R2;R3;C2")
         Okno("R1", "RO-1", "1", 0, 0)
         Okno("R2", "RO-2", "1", 50, 0)
-        Dim prije = ModelSpace().Count
         Dim poruke = UzPoruke(Sub() Module1_h.puni_formu1())
 
-        Assert.Contains(Module1_h.Lista_Prijevod_Hidraulika(477) & "1", poruke.Single())
-        Assert.Equal(0, Module1_h.frm_H.TreeView1.Nodes.Count)
-        Assert.Equal(prije, ModelSpace().Count)
+        Assert.Contains(Module1_h.Lista_Prijevod_Hidraulika(477) & "2", poruke.Single())
+        ' Only channel 1, read before the bad channel 2, stands in the trees.
+        For Each tree In {Module1_h.frm_H.TreeView1, Module1_h.frm_H.TreeView2}
+            Assert.Equal({"Kanal_1"}, tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+            Assert.Empty(tree.Nodes(0).Nodes)
+        Next
     End Sub
 
     Private Shared Function Markeri() As List(Of Polyline)
         Return ModelSpace().OfType(Of Polyline)().Where(Function(p) p.GetXDataForApplication("ElneVo_DIONICA") IsNot Nothing).ToList()
     End Function
 
-    ''' <summary>Job 4: choosing a pipe marks it, and only it, in the drawing.</summary>
+    ''' <summary>Job 4: choosing a pipe marks it, and only it, in the drawing; choosing another
+    ''' channel and going back remove the marker.</summary>
     <Fact>
     Sub OdabirCijevi_OznacavaSamoNju()
         DvaKanala()
@@ -69,6 +72,10 @@ Public Class KorakDvaTests
             Assert.Equal(Drawing.Color.Orange, f.ListView1.Items(1).SubItems(0).BackColor)
             Dim marker = Markeri().Single()
             Assert.Equal({50.0, 0, 100, 0}, {marker.GetPoint2dAt(0).X, marker.GetPoint2dAt(0).Y, marker.GetPoint2dAt(1).X, marker.GetPoint2dAt(1).Y})
+            f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes(0)
+            Assert.Empty(Markeri())
+            f.ListView1.Items(0).Selected = True
+            Assert.Single(Markeri())
         Finally
             f.Button1.PerformClick()
         End Try
@@ -118,39 +125,6 @@ Public Class KorakDvaTests
             Assert.Equal("C3", f.Label31.Text)
         Finally
             f.Hide()
-        End Try
-    End Sub
-
-    ''' <summary>Step 2's next button: the NOD_* lists of a three-level tree, then step 3.</summary>
-    <Fact>
-    Sub Dalje_PuniNodListeIzStabla()
-        NoviCrtez()
-        Registar("1;2;3")
-        Kanal("1", "R1;C1;R2")
-        Kanal("2", "R2;C2;R3")
-        Kanal("3", "R3;C3;R4")
-        Okno("R1", "RO-1", "1", 0, 0)
-        Okno("R2", "RO-2", "1", 50, 0)
-        Okno("R3", "RO-3", "2", 50, 40)
-        Okno("R4", "RO-4", "3", 90, 40)
-        Cijev("C1", "1", New Point3d(0, 0, 0), New Point3d(50, 0, 0), "PVC", "250", "5", "0")
-        Cijev("C2", "2", New Point3d(50, 40, 0), New Point3d(50, 0, 0), "PVC", "250", "5", "0")
-        Cijev("C3", "3", New Point3d(90, 40, 0), New Point3d(50, 40, 0), "PVC", "250", "5", "0")
-        KomandaTests.PokreniKomandu()
-        Module1_h.frm_HP.Button2.PerformClick()
-        Module1_h.frm_H.Button2.PerformClick()
-        Try
-            Assert.Equal({"Kanal_1"}, Module1_h.nod_root1.ToArray())
-            Assert.Equal({"Kanal_1", "Kanal_2", "Kanal_3"}, Module1_h.NOD_ime.ToArray())
-            Assert.Equal({"Kanal_1", "Kanal_1", "Kanal_1"}, Module1_h.NOD_ROOT.ToArray())
-            Assert.Equal({"Kanal_1", "Kanal_1\Kanal_2", "Kanal_1\Kanal_2\Kanal_3"}, Module1_h.NOD_STRING.ToArray())
-            Assert.Equal({"0", "1", "2"}, Module1_h.NOD_LEVEL.ToArray())
-            Assert.False(Module1_h.frm_H.Visible)
-            Assert.True(Application.OpenForms.OfType(Of Form2)().Single().Visible)
-        Finally
-            For Each f In Application.OpenForms.OfType(Of Form2)().ToList()
-                f.Close()
-            Next
         End Try
     End Sub
 

@@ -90,6 +90,37 @@ Public Class KorakTriTests
         End Try
     End Sub
 
+    ''' <summary>Three levels: Kanal_3 hangs under Kanal_2 at RO-3, Kanal_2 under Kanal_1 at RO-2.</summary>
+    <Fact>
+    Sub Tablica_TriRazine_PritokDolaziDoKorijena()
+        NoviCrtez()
+        Registar("1;2;3")
+        Kanal("1", "R1;C1;R2")
+        Kanal("2", "R2;C2;R3")
+        Kanal("3", "R3;C3;R4")
+        Okno("R1", "RO-1", "1", 0, 0)
+        Okno("R2", "RO-2", "1", 50, 0)
+        Okno("R3", "RO-3", "2", 50, 40)
+        Okno("R4", "RO-4", "3", 90, 40)
+        Cijev("C1", "1", New Point3d(0, 0, 0), New Point3d(50, 0, 0), "PVC", "250", "5", POVRSINA_1HA)
+        Cijev("C2", "2", New Point3d(50, 40, 0), New Point3d(50, 0, 0), "PVC", "250", "5", POVRSINA_1HA)
+        Cijev("C3", "3", New Point3d(90, 40, 0), New Point3d(50, 40, 0), "PVC", "250", "5", POVRSINA_1HA)
+        Dim f = TreciKorak()
+        Try
+            ' Rows: 0 Kanal_3 C3, 1 its total, 3 Kanal_2 C2, 4 its total, 6 Kanal_1 C1, 7 its total.
+            ' Each pipe drains 1 of 3 ha: 333.3 inhabitants, 2.0059 + 0.1389 = 2.1448 l/s.
+            Assert.Equal(2.1448, Broj(f, 1, 20), 4)
+            Assert.Equal("Kanal_3", f.DataGridView1.Rows(3).Cells(17).Value)
+            Assert.Equal(2.1448, Broj(f, 3, 18), 4)
+            Assert.Equal(2 * 2.1448, Broj(f, 4, 20), 4)
+            Assert.Equal("Kanal_2", f.DataGridView1.Rows(6).Cells(17).Value)
+            Assert.Equal(2 * 2.1448, Broj(f, 6, 18), 4)
+            Assert.Equal(3 * 2.1448, Broj(f, 7, 20), 4)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     ''' <summary>Automatic sizing (minimum 160 mm, 70 % fill): an OD pipe takes the listed size
     ''' less two walls, a pipe whose flow does not fit is enlarged, and a material with no size
     ''' table gives the warning and turns sizing off.</summary>

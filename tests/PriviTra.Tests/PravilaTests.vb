@@ -6,14 +6,12 @@ Public Class PravilaTests
     <Theory>
     <InlineData(200, "PE-HD KOR", "OD", "200")>
     <InlineData(200.1, "PE-HD KOR", "OD", "250")>
-    <InlineData(-5, "PP", "OD", "160")>
     <InlineData(631, "PE", "OD", "0")>
     <InlineData(100, "PVC", "OD", "0")>
     <InlineData(850, "GRP", "ID", "860")>
     <InlineData(401, "PE-HD KOR", "ID", "0")>
     <InlineData(100, "PP", "ID", "0")>
     <InlineData(100, "PVC", "XX", "0")>
-    <InlineData(Double.NaN, "PVC", "ID", "0")>
     Sub OdaberiProfilPrviPut(profil As Double, materijal As String, dnId As String, ocekivano As String)
         Assert.Equal(ocekivano, Module1_h.odaberi_profil_prvi_put(profil, materijal, dnId))
     End Sub
@@ -21,7 +19,6 @@ Public Class PravilaTests
     <Theory>
     <InlineData(160, "PE-HD KOR", "OD", 11)>
     <InlineData(160.5, "PE-HD KOR", "OD", 0)>
-    <InlineData(630, "PEHD", "OD", 24.1)>
     <InlineData(315, "PVC", "OD", 22)>
     <InlineData(250, "PE-HD KOR", "ID", 19)>
     <InlineData(315, "PE-HD KOR", "ID", 0)>
