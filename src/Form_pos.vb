@@ -334,7 +334,7 @@ Public Class Form_pos
         ODNOS_H(69) = 0.374
         ODNOS_H(70) = 0.381
         ODNOS_H(71) = 0.387
-        ODNOS_H(72) = 0.397
+        ODNOS_H(72) = 0.394
         ODNOS_H(73) = 0.401
         ODNOS_H(74) = 0.407
         ODNOS_H(75) = 0.414

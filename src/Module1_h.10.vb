@@ -271,10 +271,9 @@ Partial Module Module1_h
                         Else 'mjesoviti kanal
 
                             Dim OBiBi() As String
-                            ' For example, "3;7" gives {"3", "7"}. Unlike the single-number
-                            ' branch, empty parts are not skipped here. For example, "3;" also
-                            ' yields an entry for "".
-                            OBiBi = rez_15.Split(CType(";", Char))
+                            ' For example, "3;7" gives {"3", "7"}. As in the single-number
+                            ' branch, empty parts are skipped, so "3;" gives only {"3"}.
+                            OBiBi = rez_15.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                             ' The body repeats the single-number branch for each part, so changes
                             ' to one branch need to be made in the other as well.

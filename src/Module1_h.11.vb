@@ -77,6 +77,10 @@ Partial Module Module1_h
                         ' Entry 0 of the buffer is the application name itself, so the data fields
                         ' start at index 1.
                         Dim i As Integer = 0
+                        ' The fields that are tested and returned start from "0" for each block.
+                        SLOVENIJA_OIB_ZA_EU = "0"
+                        SLOVENIJA_PDV_BROJ_ZA_EU = "0"
+                        OPCINA = "0"
                         ' This gets the Xdata for only one application.
 
                         Dim rbXdata As ResultBuffer = entity.GetXDataForApplication("ElneVo")

@@ -51,17 +51,15 @@ Partial Module Module1_h
 
                 ' Step through the objects in the selection set
                 For Each Id As Object In Ids
-                    Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForWrite), Entity)
+                    Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForRead), Entity)
 
                     Dim oReference As BlockReference = acEnt
 
                     Dim jjj As Integer = 0
 
-                    ' The xdata is read under the reference's own layer plus "_P", not under
-                    ' lejer_r, so a reference on another layer ends the call here. Returning
-                    ' disposes the transaction uncommitted, which rolls back any labels already
-                    ' changed in this call.
-                    Dim tv As ResultBuffer = acEnt.GetXDataForApplication(oReference.Layer & "_P")
+                    ' The xdata is read under lejer_r plus "_P", the application the filter
+                    ' selected on, whatever layer the reference lies on.
+                    Dim tv As ResultBuffer = acEnt.GetXDataForApplication(lejer_r & "_P")
                     If tv Is Nothing Then
                         acTrans.Dispose()
                         Return 0
@@ -73,7 +71,7 @@ Partial Module Module1_h
                     ' Restricting the set to TEXT entities is what lets the implicit conversion to
                     ' DBText below succeed.
                     tvs_bp.SetValue(New TypedValue(DxfCode.Start, "Text,"), 0)
-                    tvs_bp.SetValue(New TypedValue(1001, oReference.Layer & "_P"), 1)
+                    tvs_bp.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
                     tvs_bp.SetValue(New TypedValue(1001, oib_r), 2)
                     Dim sf_bp As New SelectionFilter(tvs_bp)
                     Dim acSSPrompt_bp As PromptSelectionResult
@@ -88,7 +86,7 @@ Partial Module Module1_h
                             DBText1 = acEnt_bp
 
                             Dim lll As Integer = 0
-                            Dim tv_bp As ResultBuffer = acEnt_bp.GetXDataForApplication(oReference.Layer & "_P")
+                            Dim tv_bp As ResultBuffer = acEnt_bp.GetXDataForApplication(lejer_r & "_P")
                             If tv_bp Is Nothing Then
                                 ' A text without this xdata aborts the whole call, including edits
                                 ' to earlier texts and references.
@@ -199,13 +197,13 @@ Partial Module Module1_h
 
                 ' Step through the objects in the selection set
                 For Each Id As Object In Ids
-                    Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForWrite), Entity)
+                    Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForRead), Entity)
 
                     Dim oReference As BlockReference = acEnt
 
                     Dim jjj As Integer = 0
 
-                    Dim tv As ResultBuffer = acEnt.GetXDataForApplication(oReference.Layer & "_P")
+                    Dim tv As ResultBuffer = acEnt.GetXDataForApplication(lejer_r & "_P")
                     If tv Is Nothing Then
                         acTrans.Dispose()
                         Return 0
@@ -215,7 +213,7 @@ Partial Module Module1_h
 
                     Dim tvs_bp(2) As TypedValue
                     tvs_bp.SetValue(New TypedValue(DxfCode.Start, "Text,"), 0)
-                    tvs_bp.SetValue(New TypedValue(1001, oReference.Layer & "_P"), 1)
+                    tvs_bp.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
                     tvs_bp.SetValue(New TypedValue(1001, oib_r), 2)
                     Dim sf_bp As New SelectionFilter(tvs_bp)
                     Dim acSSPrompt_bp As PromptSelectionResult
@@ -230,7 +228,7 @@ Partial Module Module1_h
                             DBText1 = acEnt_bp
 
                             Dim lll As Integer = 0
-                            Dim tv_bp As ResultBuffer = acEnt_bp.GetXDataForApplication(oReference.Layer & "_P")
+                            Dim tv_bp As ResultBuffer = acEnt_bp.GetXDataForApplication(lejer_r & "_P")
                             If tv_bp Is Nothing Then
                                 acTrans.Dispose()
                                 Return 0
@@ -303,8 +301,7 @@ Partial Module Module1_h
 
         Dim oib_cijevi As String = "0ElneVo0"
 
-        ' Objects are opened for write but never changed. No Commit follows, so disposing the
-        ' transaction aborts it.
+        ' Objects are only read. No Commit follows, so disposing the transaction aborts it.
         Using acTrans As Transaction = acCurDb.TransactionManager.StartTransaction()
 
             Dim Ids1 As New ObjectIdCollection
@@ -325,7 +322,7 @@ Partial Module Module1_h
                 list = ""
                 ' Step through the objects in the selection set
                 For Each Id1 As Object In Ids1
-                    Dim acEnt1 As Entity = TryCast(acTrans.GetObject(Id1, OpenMode.ForWrite), Entity)
+                    Dim acEnt1 As Entity = TryCast(acTrans.GetObject(Id1, OpenMode.ForRead), Entity)
 
                     Dim jjj As Integer = 0
                     Dim tv1 As ResultBuffer = acEnt1.GetXDataForApplication("ElneVo_KANAL" & broj_s)
@@ -391,7 +388,7 @@ Partial Module Module1_h
                 list = ""
                 ' Step through the objects in the selection set
                 For Each Id1 As Object In Ids1
-                    Dim acEnt1 As Entity = TryCast(acTrans.GetObject(Id1, OpenMode.ForWrite), Entity)
+                    Dim acEnt1 As Entity = TryCast(acTrans.GetObject(Id1, OpenMode.ForRead), Entity)
 
                     Dim jjj As Integer = 0
                     Dim tv1 As ResultBuffer = acEnt1.GetXDataForApplication("ElneVo_KANAL" & broj_s)

@@ -226,7 +226,7 @@ Partial Module Module1_h
 
                 For Each acObjId As ObjectId In acObjIds
                     Dim acEnt As Entity = acTrans.GetObject(
-                             acObjId, OpenMode.ForWrite)
+                             acObjId, OpenMode.ForRead)
 
                     Dim L_COUNT = 0
                     Dim acXdata As ResultBuffer =
@@ -351,14 +351,14 @@ Partial Module Module1_h
                 Dim acSSet As SelectionSet = acSSPrompt.Value
                 acObjIds = New ObjectIdCollection(acSSet.GetObjectIds)
 
-                NAZIV_VALUE = "0"
-                CAPVALUE = "0"
                 For Each acObjId As ObjectId In acObjIds
 
 
                     Dim acEntity As Entity = acTrans.GetObject(
-                        acObjId, OpenMode.ForWrite)
+                        acObjId, OpenMode.ForRead)
                     L_COUNT = 0
+                    NAZIV_VALUE = "0"
+                    CAPVALUE = "0"
                     Dim acXdata As ResultBuffer =
                         acEntity.GetXDataForApplication("ElneVo")
                     If acXdata Is Nothing Then

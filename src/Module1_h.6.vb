@@ -130,7 +130,7 @@ Partial Module Module1_h
                 ' circle's list is the one returned.
                 For Each acObjId As Object In acObjIdColl
 
-                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForWrite)
+                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForRead)
 
                     Dim CNTR As Integer = 0
 
@@ -223,7 +223,7 @@ Partial Module Module1_h
 
                 For Each acObjId As Object In acObjIdColl
 
-                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForWrite)
+                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForRead)
 
                     Dim CNTR As Integer = 0
 
@@ -342,7 +342,7 @@ Partial Module Module1_h
 
                 For Each acObjId As Object In acObjIdColl
 
-                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForWrite)
+                    Dim acEnt As Entity = acTrans.GetObject(acObjId, OpenMode.ForRead)
 
                     ' The cast to BlockReference below depends on this check.
                     If TypeOf acEnt Is BlockReference Then

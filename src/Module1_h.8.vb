@@ -49,8 +49,8 @@ Partial Module Module1_h
 
         Using acDoc.LockDocument()
 
-            ' Entities are opened for write inside this transaction, which is why the document is
-            ' locked first.
+            ' The drawing is read here while a form is open, which is why the document is locked
+            ' first.
             Using acTr As Transaction = acCurDb.TransactionManager.StartTransaction()
 
                 Dim idCol1 As ObjectIdCollection = New ObjectIdCollection
@@ -119,7 +119,7 @@ Partial Module Module1_h
                             End If
 
                             For Each idCl1 In idCol2
-                                Dim acEnt1 As Entity = acTr.GetObject(idCl1, OpenMode.ForWrite)
+                                Dim acEnt1 As Entity = acTr.GetObject(idCl1, OpenMode.ForRead)
 
                                 Dim brojac1 As Double = 0
                                 Dim xDataValues1 As TypedValue
@@ -187,7 +187,7 @@ Partial Module Module1_h
 
                         End If
                     Else
-                        Dim lstsasl() As String = BROD_KONCNA.Split(CType(";", Char))
+                        Dim lstsasl() As String = BROD_KONCNA.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
                         For i1 As Integer = 0 To UBound(lstsasl)
                             Dim idCol3 As ObjectIdCollection = New ObjectIdCollection
 
@@ -210,7 +210,7 @@ Partial Module Module1_h
                             End If
 
                             For Each idCl2 In idCol3
-                                Dim acEnt2 As Entity = acTr.GetObject(idCl2, OpenMode.ForWrite)
+                                Dim acEnt2 As Entity = acTr.GetObject(idCl2, OpenMode.ForRead)
 
                                 Dim brojac2 As Double = 0
                                 Dim xDataValues2 As TypedValue
@@ -285,7 +285,8 @@ Partial Module Module1_h
 
         ' The first pass attaches children whose parent is a root. Each child placed in TreeView1
         ' is recorded in L1 (its number), L2 (its name) and L4 (its parent number) so the later
-        ' passes can hang grandchildren under it. Its position is also queued for removal.
+        ' passes can hang grandchildren under it. Its position is queued for removal once, even
+        ' when its parent stands in the trees more than once.
         For i As Integer = 0 To IME_DRUGI_list.Count - 1
             For i1 As Integer = 0 To BROJ_PRVI_list.Count - 1
                 If BROJ_PRVI_list(i1) = SVE_IME_LISTA_L3(i) Then
@@ -309,7 +310,7 @@ Partial Module Module1_h
                             SVE_IME_LISTA_L1.Add(IME_DRUGI_list(i))
                             SVE_IME_LISTA_L2.Add(SVE_IME_LISTA_L(i))
                             SVE_IME_LISTA_L4.Add(SVE_IME_LISTA_L3(i))
-                            POZICIJE_POBRISANIH.Add(i)
+                            If Not POZICIJE_POBRISANIH.Contains(i) Then POZICIJE_POBRISANIH.Add(i)
                         End If
                         i2 += 1
                     Next
@@ -357,7 +358,7 @@ Partial Module Module1_h
                         SVE_IME_LISTA_L1.Add(IME_DRUGI_list(i))
                         SVE_IME_LISTA_L2.Add(SVE_IME_LISTA_L(i))
                         SVE_IME_LISTA_L4.Add(SVE_IME_LISTA_L3(i))
-                        POZICIJE_POBRISANIH.Add(i)
+                        If Not POZICIJE_POBRISANIH.Contains(i) Then POZICIJE_POBRISANIH.Add(i)
 
                     End If
                 Next

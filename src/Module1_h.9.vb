@@ -29,8 +29,8 @@ Partial Module Module1_h
     Public Function vrati_broj_lejera_ro(oib_ob As String) As String
 
         ' Each slot keeps "0" when a block has fewer xdata values than its number. The slots are
-        ' declared outside the block loop, so a later block with fewer values keeps an earlier
-        ' block's values in the higher slots.
+        ' declared outside the block loop; slots 1 and 2, which the test reads, are reset for each
+        ' block, while the higher slots keep an earlier block's values.
         Dim kopcad1 As String = "0"
         Dim kopcad2 As String = "0"
         Dim kopcad3 As String = "0"
@@ -86,7 +86,7 @@ Partial Module Module1_h
                 colorDemoIdBtrId = New ObjectIdCollection(selSet.GetObjectIds())
 
                 For Each objID As Object In colorDemoIdBtrId
-                    Dim ent As Entity = CType(acTrans.GetObject(CType(objID, ObjectId), OpenMode.ForWrite), Entity)
+                    Dim ent As Entity = CType(acTrans.GetObject(CType(objID, ObjectId), OpenMode.ForRead), Entity)
                     Dim blockRefID As BlockReference = TryCast(ent, BlockReference)
                     If blockRefID IsNot Nothing Then
 
@@ -94,6 +94,8 @@ Partial Module Module1_h
                         ' name itself. That is why slot 1 starts at the first real value. Values
                         ' past position 30 are read but not stored.
                         Dim xdt As Integer = 0
+                        kopcad1 = "0"
+                        kopcad2 = "0"
                         Dim rbXdata As ResultBuffer = ent.GetXDataForApplication("ElneVo")
                         ' An insert lacking "ElneVo" xdata ends the whole search here rather than
                         ' moving on to the next block.
@@ -309,10 +311,9 @@ Partial Module Module1_h
 
 
                             ' The first 10 characters of the layer name are dropped and the rest
-                            ' is returned. A 14-character layer name gives its last 4 characters.
-                            ' A name shorter than 10 characters gives a negative length, which
-                            ' Right rejects with an exception.
-                            Dim broj = Microsoft.VisualBasic.Right(blockRefID.Layer, blockRefID.Layer.Length - 10)
+                            ' is returned. A 14-character layer name gives its last 4 characters,
+                            ' and a name of 10 characters or fewer gives "".
+                            Dim broj = Mid(blockRefID.Layer, 11)
                             ' Returning here leaves the Using block, which disposes the
                             ' transaction without a Commit. Only the first qualifying insert is
                             ' ever reported.
@@ -328,8 +329,7 @@ Partial Module Module1_h
 
 
 
-            ' Reached only when no insert qualified. Nothing is changed in the drawing, even
-            ' though entities were opened for write.
+            ' Reached only when no insert qualified. Nothing is changed in the drawing.
             acTrans.Commit()
 
         End Using

@@ -52,6 +52,27 @@ Public Class KorakDvaTests
         Next
     End Sub
 
+    ''' <summary>A root channel drawn with two circles is read twice; the channels listed
+    ''' before its child still reach the trees.</summary>
+    <Fact>
+    Sub PuniFormu1_KorijenDvaPuta_UnukOstajeUStablu()
+        NoviCrtez()
+        Registar("1;3;2")
+        Kanal("1", "R1;C1;R2")
+        Kanal("1", "R1;C1;R2")
+        Kanal("2", "R2;C2;R3")
+        Kanal("3", "R3;C3;R4")
+        Okno("R1", "RO-1", "1", 0, 0)
+        Okno("R2", "RO-2", "1", 50, 0)
+        Okno("R3", "RO-3", "2", 50, 40)
+        Okno("R4", "RO-4", "3", 90, 40)
+        Module1_h.puni_formu1()
+
+        For Each tree In {Module1_h.frm_H.TreeView1, Module1_h.frm_H.TreeView2}
+            Assert.Equal("Kanal_2", tree.Nodes.Find("Kanal_3", True).First().Parent.Text)
+        Next
+    End Sub
+
     Private Shared Function Markeri() As List(Of Polyline)
         Return ModelSpace().OfType(Of Polyline)().Where(Function(p) p.GetXDataForApplication("ElneVo_DIONICA") IsNot Nothing).ToList()
     End Function
