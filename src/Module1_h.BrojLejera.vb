@@ -68,12 +68,12 @@ Partial Module Module1_h
 
         Using acTrans As Transaction = acCurDb.TransactionManager.StartTransaction()
             Dim colorDemoIdBtrId As New ObjectIdCollection
-            ' Both 1001 entries act as registered-application-name tests. An insert passes only if
-            ' it has xdata for "ElneVo" and also for the application named by oib_ob.
+            ' Both app-name entries act as registered-application-name tests. An insert passes only
+            ' if it has xdata for "ElneVo" and also for the application named by oib_ob.
             Dim filList(2) As TypedValue
-            filList.SetValue(New TypedValue(1001, "ElneVo"), 0)
+            filList.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo"), 0)
             filList.SetValue(New TypedValue(DxfCode.Start, "INSERT"), 1)
-            filList.SetValue(New TypedValue(1001, oib_ob), 2)
+            filList.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_ob), 2)
             Dim actRes As PromptSelectionResult
             Dim selectionFilter As SelectionFilter = New SelectionFilter(filList)
             Dim ed As Editor = Application.DocumentManager.MdiActiveDocument.Editor

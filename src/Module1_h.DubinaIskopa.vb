@@ -36,8 +36,8 @@ Partial Module Module1_h
             ' The block-name entry limits the set to ESSO_KT references, which the implicit
             ' conversion to BlockReference relies on.
             tvs.SetValue(New TypedValue(DxfCode.BlockName, "ESSO_KT"), 0)
-            tvs.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
-            tvs.SetValue(New TypedValue(1001, oib_r), 2)
+            tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, lejer_r & "_P"), 1)
+            tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_r), 2)
 
             Dim sf As New SelectionFilter(tvs)
             Dim acSSPrompt As PromptSelectionResult
@@ -71,8 +71,8 @@ Partial Module Module1_h
                     ' Restricting the set to TEXT entities is what lets the implicit conversion to
                     ' DBText below succeed.
                     tvs_bp.SetValue(New TypedValue(DxfCode.Start, "Text,"), 0)
-                    tvs_bp.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
-                    tvs_bp.SetValue(New TypedValue(1001, oib_r), 2)
+                    tvs_bp.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, lejer_r & "_P"), 1)
+                    tvs_bp.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_r), 2)
                     Dim sf_bp As New SelectionFilter(tvs_bp)
                     Dim acSSPrompt_bp As PromptSelectionResult
                     Dim acSSet_bp As SelectionSet
@@ -183,8 +183,8 @@ Partial Module Module1_h
 
 
             tvs.SetValue(New TypedValue(DxfCode.BlockName, "ESSO_KT"), 0)
-            tvs.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
-            tvs.SetValue(New TypedValue(1001, oib_r), 2)
+            tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, lejer_r & "_P"), 1)
+            tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_r), 2)
 
             Dim sf As New SelectionFilter(tvs)
             Dim acSSPrompt As PromptSelectionResult
@@ -213,8 +213,8 @@ Partial Module Module1_h
 
                     Dim tvs_bp(2) As TypedValue
                     tvs_bp.SetValue(New TypedValue(DxfCode.Start, "Text,"), 0)
-                    tvs_bp.SetValue(New TypedValue(1001, lejer_r & "_P"), 1)
-                    tvs_bp.SetValue(New TypedValue(1001, oib_r), 2)
+                    tvs_bp.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, lejer_r & "_P"), 1)
+                    tvs_bp.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_r), 2)
                     Dim sf_bp As New SelectionFilter(tvs_bp)
                     Dim acSSPrompt_bp As PromptSelectionResult
                     Dim acSSet_bp As SelectionSet
@@ -307,7 +307,7 @@ Partial Module Module1_h
             Dim Ids1 As New ObjectIdCollection
             Dim tvs1(1) As TypedValue
             tvs1.SetValue(New TypedValue(DxfCode.Start, "Circle,"), 0)
-            tvs1.SetValue(New TypedValue(1001, "ElneVo_KANAL" & broj_s), 1)
+            tvs1.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL" & broj_s), 1)
             Dim sf1 As New SelectionFilter(tvs1)
 
             Dim acSSPrompt1 As PromptSelectionResult
@@ -375,7 +375,7 @@ Partial Module Module1_h
             Dim Ids1 As New ObjectIdCollection
             Dim tvs1(1) As TypedValue
             tvs1.SetValue(New TypedValue(DxfCode.Start, "Circle,"), 0)
-            tvs1.SetValue(New TypedValue(1001, "ElneVo_KANAL" & broj_s), 1)
+            tvs1.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL" & broj_s), 1)
             Dim sf1 As New SelectionFilter(tvs1)
 
             Dim acSSPrompt1 As PromptSelectionResult

@@ -58,7 +58,7 @@ Partial Module Module1_h
             ' Selects only block references (INSERT) that carry xdata under both ElneVo and the
             ' application name passed in oib_ob.
             tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo"), 0)
-            tvs.SetValue(New TypedValue(0, "INSERT"), 1)
+            tvs.SetValue(New TypedValue(DxfCode.Start, "INSERT"), 1)
             tvs.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, oib_ob), 2)
             Dim sf As New SelectionFilter(tvs)
 

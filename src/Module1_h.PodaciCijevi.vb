@@ -51,9 +51,9 @@ Partial Module Module1_h
         Using TR As Transaction = db.TransactionManager.StartTransaction
             Dim ObjIdColl As New ObjectIdCollection
             Dim typeValues(2) As TypedValue
-            ' Group 1001 limits the selection to entities carrying xdata registered under
+            ' The app-name entry limits the selection to entities carrying xdata registered under
             ' "ElneVo", in addition to the type and layer conditions.
-            typeValues.SetValue(New TypedValue(1001, "ElneVo"), 0)
+            typeValues.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo"), 0)
             typeValues.SetValue(New TypedValue(DxfCode.Start, "LINE"), 1)
             typeValues.SetValue(New TypedValue(DxfCode.LayerName, lejer), 2)
             Dim sFilter As SelectionFilter = New SelectionFilter(typeValues)
@@ -283,7 +283,7 @@ Jump:
         Using TR As Transaction = db.TransactionManager.StartTransaction
             Dim ObjIdColl As New ObjectIdCollection
             Dim typeValues(2) As TypedValue
-            typeValues.SetValue(New TypedValue(1001, "ElneVo"), 0)
+            typeValues.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo"), 0)
             typeValues.SetValue(New TypedValue(DxfCode.Start, "LINE"), 1)
             typeValues.SetValue(New TypedValue(DxfCode.LayerName, lejer), 2)
             Dim sFilter As SelectionFilter = New SelectionFilter(typeValues)

@@ -25,11 +25,11 @@ Partial Module Module1_h
         Using MyTransaction = myDatabase.TransactionManager.StartTransaction()
             Dim sset1 As ObjectIdCollection = New ObjectIdCollection
             Dim filterlist1 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(2) {}
-            ' The 1001 entry limits SelectAll to entities on layer LEJER_C that carry xdata for
+            ' The app-name entry limits SelectAll to entities on layer LEJER_C that carry xdata for
             ' LEJER_C_P.
-            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(8, LEJER_C), 1)
-            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(0, "LINE"), 2)
+            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.LayerName, LEJER_C), 1)
+            filterlist1.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.Start, "LINE"), 2)
             Dim myfilter1 As Autodesk.AutoCAD.EditorInput.SelectionFilter = New Autodesk.AutoCAD.EditorInput.SelectionFilter(filterlist1)
             Dim myEditor1 As Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
             Dim mySelectionResult1 As PromptSelectionResult = myEditor1.SelectAll(myfilter1)
@@ -131,13 +131,13 @@ Partial Module Module1_h
                             MyPoint.StartPoint = New Point3d(MyPoint.StartPoint.X, MyPoint.StartPoint.Y + prebaci, 0)
                             MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y + prebaci, 0)
                             Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DODAT), 6)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
                             ' This replaces the whole LEJER_C_P xdata. Slots 3 to 5 now hold
                             ' DN_CIJEVI, DN_ID and DEB_ST, and the next call reads them back as
@@ -184,13 +184,13 @@ Partial Module Module1_h
                             MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y + prebaci, 0)
 
                             Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DODAT), 6)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
                             MyPoint.XData = kof29
 
@@ -198,13 +198,13 @@ Partial Module Module1_h
                         ' DLC lines are not moved; only their stored size data is refreshed.
                         If OIB = OIB_C And SKRAC = "DLC" Then
                             Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DODAT), 6)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
                             MyPoint.XData = kof29
 
@@ -229,13 +229,13 @@ Partial Module Module1_h
                             MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y - prebaci, 0)
 
                             Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DODAT), 6)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
                             MyPoint.XData = kof29
 
@@ -258,13 +258,13 @@ Partial Module Module1_h
 
 
                             Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1000, DODAT), 6)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
                             MyPoint.XData = kof29
                             Dim oib_cij1 As String
@@ -293,11 +293,11 @@ Partial Module Module1_h
         Using MyTransaction = myDatabase.TransactionManager.StartTransaction
             Dim sset As ObjectIdCollection = New ObjectIdCollection
             Dim filterlist As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(2) {}
-            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(1001, LEJER_C & "_P"), 0)
-            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(8, LEJER_C), 1)
+            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.LayerName, LEJER_C), 1)
             ' DXF type lists are comma separated and matched without regard to case, so "Text,"
             ' selects only TEXT entities.
-            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(0, "Text,"), 2) 'prepravlja neke stare nemaju liniju nego text za cijev stare verzije
+            filterlist.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.Start, "Text,"), 2) 'prepravlja neke stare nemaju liniju nego text za cijev stare verzije
             Dim myfilter As Autodesk.AutoCAD.EditorInput.SelectionFilter = New Autodesk.AutoCAD.EditorInput.SelectionFilter(filterlist)
             Dim myEditor As Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
             Dim mySelectionResult As PromptSelectionResult = myEditor.SelectAll(myfilter)
