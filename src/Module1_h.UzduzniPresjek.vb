@@ -40,21 +40,20 @@ Partial Module Module1_h
                 For Each my As Object In sset1
                     MyEntity = MyTransaction.GetObject(my, OpenMode.ForWrite)
                     If TypeOf MyEntity Is Line Then
-                        Dim MyPoint As Line = DirectCast(MyEntity, Line)
+                        Dim MyLine As Line = DirectCast(MyEntity, Line)
                         Dim ie As Integer = 0
-                        Dim oop As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = MyEntity.GetXDataForApplication(LEJER_C & "_P")
-                        If oop Is Nothing Then
+                        Dim xdata As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = MyEntity.GetXDataForApplication(LEJER_C & "_P")
+                        If xdata Is Nothing Then
                             ' Disposing without Commit aborts the transaction, so every line
                             ' already shifted in this pass is rolled back. The text pass below
                             ' never runs.
                             MyTransaction.Dispose()
-                            Dim taa7 As Boolean = 0
-                            Return taa7
+                            Return False
                         End If
                         ' Slot 0 is the 1001 application name, so data starts at slot 1. If a line
                         ' has a shorter xdata list, the missing fields keep the values read from
                         ' the previous line.
-                        For Each itm As Autodesk.AutoCAD.DatabaseServices.TypedValue In oop
+                        For Each itm As Autodesk.AutoCAD.DatabaseServices.TypedValue In xdata
                             If ie = 1 Then
                                 OIB = itm.Value.ToString
                             End If
@@ -92,19 +91,19 @@ Partial Module Module1_h
                                 KKRAJ = "ID"
                                 OD_ID = "0"
                             End If
-                            Dim dimenzija_cijevi1 As Double = DN_CIJEVI
-                            Dim dimenzuj49 As Double = KPOC
+                            Dim nova_dimenzija As Double = DN_CIJEVI
+                            Dim stara_dimenzija As Double = KPOC
 
                             If KKRAJ = "ID" Then
-                                dimenzuj49 = KPOC
+                                stara_dimenzija = KPOC
                             End If
                             If DN_ID = "ID" Then
-                                dimenzija_cijevi1 = DN_CIJEVI
+                                nova_dimenzija = DN_CIJEVI
                             End If
                             If KKRAJ = "OD" Then
                                 ' For an outer size the stored wall is taken off both sides. For
                                 ' example, KPOC 315 with OD_ID 15 gives 285.
-                                dimenzuj49 = KPOC - (OD_ID * 2)
+                                stara_dimenzija = KPOC - (OD_ID * 2)
                             End If
 
 
@@ -112,12 +111,12 @@ Partial Module Module1_h
 
                                 ' For example, an outer 315 with DEB_ST 15 gives 285. If DN_ID is
                                 ' neither ID nor OD, DN_CIJEVI is used unchanged.
-                                dimenzija_cijevi1 = DN_CIJEVI - (DEB_ST * 2)
+                                nova_dimenzija = DN_CIJEVI - (DEB_ST * 2)
 
                             End If
                             ' POMICANJE U VISINSKOM PRESJEKU 
 
-                            Dim prebaci As Double = dimenzija_cijevi1 - dimenzuj49
+                            Dim prebaci As Double = nova_dimenzija - stara_dimenzija
                             If prebaci = 0 Then
                             Else
                                 ' The size difference is scaled by 0.001. Going from 250 to 300
@@ -128,22 +127,21 @@ Partial Module Module1_h
 
 
                             ' Only Y changes, and Z is forced to 0 at both ends.
-                            MyPoint.StartPoint = New Point3d(MyPoint.StartPoint.X, MyPoint.StartPoint.Y + prebaci, 0)
-                            MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y + prebaci, 0)
-                            Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
-                            Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
+                            MyLine.StartPoint = New Point3d(MyLine.StartPoint.X, MyLine.StartPoint.Y + prebaci, 0)
+                            MyLine.EndPoint = New Point3d(MyLine.EndPoint.X, MyLine.EndPoint.Y + prebaci, 0)
+                            Dim novi_xdata As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
                             ' This replaces the whole LEJER_C_P xdata. Slots 3 to 5 now hold
                             ' DN_CIJEVI, DN_ID and DEB_ST, and the next call reads them back as
                             ' KPOC, KKRAJ and OD_ID. The shift is therefore always relative to the
                             ' last stored size.
-                            MyPoint.XData = kof29
+                            MyLine.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(novi_xdata)
 
                         End If
                         If OIB = OIB_C And SKRAC = "GLC1" Then
@@ -152,61 +150,59 @@ Partial Module Module1_h
                                 KKRAJ = "ID"
                                 OD_ID = "0"
                             End If
-                            Dim dimenzija_cijevi1 As Double = DN_CIJEVI
-                            Dim dimenzuj49 As Double = KPOC
+                            Dim nova_dimenzija As Double = DN_CIJEVI
+                            Dim stara_dimenzija As Double = KPOC
                             If KKRAJ = "ID" Then
                                 ' This branch adds one wall instead of subtracting two. A stored
                                 ' 250 ID with OD_ID 10 gives 260, and a new 300 ID with DEB_ST 12
                                 ' gives 312, so the line moves up by 0.052.
-                                dimenzuj49 = CDbl(KPOC) + CDbl(OD_ID)
+                                stara_dimenzija = CDbl(KPOC) + CDbl(OD_ID)
                             End If
                             If DN_ID = "ID" Then
-                                dimenzija_cijevi1 = CDbl(DN_CIJEVI) + CDbl(DEB_ST)
+                                nova_dimenzija = CDbl(DN_CIJEVI) + CDbl(DEB_ST)
                             End If
 
 
                             If KKRAJ = "OD" Then
                                 ' For OD only one wall is subtracted here, unlike the GLC branch.
-                                dimenzuj49 = KPOC - OD_ID
+                                stara_dimenzija = KPOC - OD_ID
                             End If
                             If DN_ID = "OD" Then
-                                dimenzija_cijevi1 = DN_CIJEVI - DEB_ST
+                                nova_dimenzija = DN_CIJEVI - DEB_ST
                             End If
                             'prebacivanje linija u visinskom presjeku 
-                            Dim prebaci As Double = dimenzija_cijevi1 - dimenzuj49
+                            Dim prebaci As Double = nova_dimenzija - stara_dimenzija
                             If prebaci = 0 Then
                             Else
                                 prebaci = prebaci * 0.001
                             End If
 
 
-                            MyPoint.StartPoint = New Point3d(MyPoint.StartPoint.X, MyPoint.StartPoint.Y + prebaci, 0)
-                            MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y + prebaci, 0)
+                            MyLine.StartPoint = New Point3d(MyLine.StartPoint.X, MyLine.StartPoint.Y + prebaci, 0)
+                            MyLine.EndPoint = New Point3d(MyLine.EndPoint.X, MyLine.EndPoint.Y + prebaci, 0)
 
-                            Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
-                            Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
-                            MyPoint.XData = kof29
+                            Dim novi_xdata As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
+                            MyLine.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(novi_xdata)
 
                         End If
                         ' DLC lines are not moved; only their stored size data is refreshed.
                         If OIB = OIB_C And SKRAC = "DLC" Then
-                            Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
-                            Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
-                            MyPoint.XData = kof29
+                            Dim novi_xdata As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
+                            MyLine.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(novi_xdata)
 
                         End If
                         If OIB = OIB_C And SKRAC = "DLC1" Then
@@ -225,19 +221,18 @@ Partial Module Module1_h
                             Else
                                 prebaci = prebaci * 0.001
                             End If
-                            MyPoint.StartPoint = New Point3d(MyPoint.StartPoint.X, MyPoint.StartPoint.Y - prebaci, 0)
-                            MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y - prebaci, 0)
+                            MyLine.StartPoint = New Point3d(MyLine.StartPoint.X, MyLine.StartPoint.Y - prebaci, 0)
+                            MyLine.EndPoint = New Point3d(MyLine.EndPoint.X, MyLine.EndPoint.Y - prebaci, 0)
 
-                            Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
-                            Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
-                            MyPoint.XData = kof29
+                            Dim novi_xdata As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
+                            MyLine.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(novi_xdata)
 
                         End If
                         ' DEBS moves the same way as DLC1 and also updates trench depths on the
@@ -253,34 +248,33 @@ Partial Module Module1_h
                             Else
                                 prebaci = prebaci * 0.001
                             End If
-                            MyPoint.StartPoint = New Point3d(MyPoint.StartPoint.X, MyPoint.StartPoint.Y - prebaci, 0)
-                            MyPoint.EndPoint = New Point3d(MyPoint.EndPoint.X, MyPoint.EndPoint.Y - prebaci, 0)
+                            MyLine.StartPoint = New Point3d(MyLine.StartPoint.X, MyLine.StartPoint.Y - prebaci, 0)
+                            MyLine.EndPoint = New Point3d(MyLine.EndPoint.X, MyLine.EndPoint.Y - prebaci, 0)
 
 
-                            Dim filterlist29 As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
-                            filterlist29.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
-                            Dim kof29 As New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(filterlist29)
-                            MyPoint.XData = kof29
+                            Dim novi_xdata As Autodesk.AutoCAD.DatabaseServices.TypedValue() = New Autodesk.AutoCAD.DatabaseServices.TypedValue(6) {}
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataRegAppName, LEJER_C & "_P"), 0)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, OIB), 1)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, SKRAC), 2)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_CIJEVI), 3)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DN_ID), 4)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DEB_ST), 5)
+                            novi_xdata.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(DxfCode.ExtendedDataAsciiString, DODAT), 6)
+                            MyLine.XData = New Autodesk.AutoCAD.DatabaseServices.ResultBuffer(novi_xdata)
                             Dim oib_cij1 As String
-                            Dim nmp3 As String
+                            Dim broj_kanala As String
                             ' This drops the first 10 characters of the layer name. Right throws
                             ' for a layer name shorter than 10 characters.
-                            nmp3 = Right(LEJER_C, LEJER_C.Length - 10)
-                            oib_cij1 = oib_cijevi_poslije(OIB, nmp3)
+                            broj_kanala = Right(LEJER_C, LEJER_C.Length - 10)
+                            oib_cij1 = oib_cijevi_poslije(OIB, broj_kanala)
                             ' This runs after the move so the neighbours get the shifted Y: the
                             ' end point goes to the following pipe and the start point to the
                             ' preceding one.
-                            PROMJENA_DUB_ISKOPA_L(oib_cij1, LEJER_C, MyPoint.EndPoint.Y)
+                            PROMJENA_DUB_ISKOPA_L(oib_cij1, LEJER_C, MyLine.EndPoint.Y)
 
                             Dim oib_cij2 As String
-                            oib_cij2 = oib_cijevi_prije(OIB, nmp3)
-                            PROMJENA_DUB_ISKOPA_D(oib_cij2, LEJER_C, MyPoint.StartPoint.Y)
+                            oib_cij2 = oib_cijevi_prije(OIB, broj_kanala)
+                            PROMJENA_DUB_ISKOPA_D(oib_cij2, LEJER_C, MyLine.StartPoint.Y)
                         End If
                     End If
                 Next
@@ -308,17 +302,16 @@ Partial Module Module1_h
                 For Each my As Object In sset
                     MyEntity = MyTransaction.GetObject(my, OpenMode.ForWrite)
                     If TypeOf MyEntity Is DBText Then
-                        Dim MyPoint As DBText = DirectCast(MyEntity, DBText)
+                        Dim MyText As DBText = DirectCast(MyEntity, DBText)
                         Dim ie As Integer = 0
-                        Dim oop As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = MyEntity.GetXDataForApplication(LEJER_C & "_P")
-                        If oop Is Nothing Then
+                        Dim xdata As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = MyEntity.GetXDataForApplication(LEJER_C & "_P")
+                        If xdata Is Nothing Then
                             ' The line pass is already committed by now, so only the text changes
                             ' from this pass are lost.
                             MyTransaction.Dispose()
-                            Dim aa7 As Boolean = 0
-                            Return aa7
+                            Return False
                         End If
-                        For Each itm As Autodesk.AutoCAD.DatabaseServices.TypedValue In oop
+                        For Each itm As Autodesk.AutoCAD.DatabaseServices.TypedValue In xdata
                             If ie = 1 Then
                                 OIB = itm.Value.ToString
                             End If
@@ -346,7 +339,7 @@ Partial Module Module1_h
                         If OIB = OIB_C And SKRAC = "TDN" Then
                             ' For example, DN_CIJEVI "300" yields "DN300". The value is written as
                             ' passed, without separator normalization.
-                            MyPoint.TextString = "DN" & DN_CIJEVI
+                            MyText.TextString = "DN" & DN_CIJEVI
 
 
                         End If
