@@ -14,9 +14,8 @@ Partial Module Module1_h
     ''' </summary>
     Public Function PROMJENA_DUB_ISKOPA_L(oib_r As String, lejer_r As String, Y_KOORDINATA_DUB_ISKOPA As Double)
 
-        Dim novi_lejer1 As String = "0"
         Dim oib As String = "0"
-        Dim novi_lejer As String = "0"
+        Dim SKRAC As String = "0"
         Dim nova_sirina As String = "0"
         Dim NOVA_VISINA As String = "0"
         Dim NOVE_LIJEVA_KOTA As String = "0"
@@ -54,8 +53,6 @@ Partial Module Module1_h
                     Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForRead), Entity)
 
                     Dim oReference As BlockReference = acEnt
-
-                    Dim jjj As Integer = 0
 
                     ' The xdata is read under lejer_r plus "_P", the application the filter
                     ' selected on, whatever layer the reference lies on.
@@ -103,7 +100,7 @@ Partial Module Module1_h
                             While tvs_bp_k.MoveNext
                                 tvalues_bp_k = tvs_bp_k.Current
                                 If lll = 1 Then oib = tvalues_bp_k.Value.ToString
-                                If lll = 2 Then novi_lejer = tvalues_bp_k.Value.ToString
+                                If lll = 2 Then SKRAC = tvalues_bp_k.Value.ToString
                                 If lll = 3 Then nova_sirina = tvalues_bp_k.Value.ToString
                                 If lll = 4 Then NOVA_VISINA = tvalues_bp_k.Value.ToString
                                 If lll = 5 Then NOVE_LIJEVA_KOTA = tvalues_bp_k.Value.ToString
@@ -119,7 +116,7 @@ Partial Module Module1_h
                             Dim Ulaz_mjesto_decimalnog_zareza As Double = 0.6
                             If Mid$(Ulaz_mjesto_decimalnog_zareza.ToString, 2, 1) = "." Then
                                 oib = oib.Replace(",", ".")
-                                novi_lejer = novi_lejer.Replace(",", ".")
+                                SKRAC = SKRAC.Replace(",", ".")
                                 nova_sirina = nova_sirina.Replace(",", ".")
                                 NOVA_VISINA = NOVA_VISINA.Replace(",", ".")
                                 NOVE_LIJEVA_KOTA = NOVE_LIJEVA_KOTA.Replace(",", ".")
@@ -127,7 +124,7 @@ Partial Module Module1_h
                             End If
                             If Mid$(Ulaz_mjesto_decimalnog_zareza.ToString, 2, 1) = "," Then
                                 oib = oib.Replace(".", ",")
-                                novi_lejer = novi_lejer.Replace(".", ",")
+                                SKRAC = SKRAC.Replace(".", ",")
                                 nova_sirina = nova_sirina.Replace(".", ",")
                                 NOVA_VISINA = NOVA_VISINA.Replace(".", ",")
                                 NOVE_LIJEVA_KOTA = NOVE_LIJEVA_KOTA.Replace(".", ",")
@@ -136,7 +133,7 @@ Partial Module Module1_h
 
                             ' Only texts tagged "TDIL" for the same oib are rewritten. Other texts
                             ' carrying the same xdata are left untouched.
-                            If novi_lejer = "TDIL" And oib_r = oib Then
+                            If SKRAC = "TDIL" And oib_r = oib Then
                                 ' The depth is the manhole's insertion Y minus the given Y. CStr
                                 ' and CDbl both use the current culture, so the text converts back
                                 ' to a number before it is rounded. Example: 105.237 - 102.5 gives
@@ -165,9 +162,8 @@ Partial Module Module1_h
     ''' </summary>
     Public Function PROMJENA_DUB_ISKOPA_D(oib_r As String, lejer_r As String, Y_KOORDINATA_DUB_ISKOPA As Double)
 
-        Dim novi_lejer1 As String = "0"
         Dim oib As String = "0"
-        Dim novi_lejer As String = "0"
+        Dim SKRAC As String = "0"
         Dim nova_sirina As String = "0"
         Dim NOVA_VISINA As String = "0"
         Dim NOVE_LIJEVA_KOTA As String = "0"
@@ -200,8 +196,6 @@ Partial Module Module1_h
                     Dim acEnt As Entity = TryCast(acTrans.GetObject(Id, OpenMode.ForRead), Entity)
 
                     Dim oReference As BlockReference = acEnt
-
-                    Dim jjj As Integer = 0
 
                     Dim tv As ResultBuffer = acEnt.GetXDataForApplication(lejer_r & "_P")
                     If tv Is Nothing Then
@@ -240,7 +234,7 @@ Partial Module Module1_h
                             While tvs_bp_k.MoveNext
                                 tvalues_bp_k = tvs_bp_k.Current
                                 If lll = 1 Then oib = tvalues_bp_k.Value.ToString
-                                If lll = 2 Then novi_lejer = tvalues_bp_k.Value.ToString
+                                If lll = 2 Then SKRAC = tvalues_bp_k.Value.ToString
                                 If lll = 3 Then nova_sirina = tvalues_bp_k.Value.ToString
                                 If lll = 4 Then NOVA_VISINA = tvalues_bp_k.Value.ToString
                                 If lll = 5 Then NOVE_LIJEVA_KOTA = tvalues_bp_k.Value.ToString
@@ -252,7 +246,7 @@ Partial Module Module1_h
                             Dim Ulaz_mjesto_decimalnog_zareza As Double = 0.6
                             If Mid$(Ulaz_mjesto_decimalnog_zareza.ToString, 2, 1) = "." Then
                                 oib = oib.Replace(",", ".")
-                                novi_lejer = novi_lejer.Replace(",", ".")
+                                SKRAC = SKRAC.Replace(",", ".")
                                 nova_sirina = nova_sirina.Replace(",", ".")
                                 NOVA_VISINA = NOVA_VISINA.Replace(",", ".")
                                 NOVE_LIJEVA_KOTA = NOVE_LIJEVA_KOTA.Replace(",", ".")
@@ -260,14 +254,14 @@ Partial Module Module1_h
                             End If
                             If Mid$(Ulaz_mjesto_decimalnog_zareza.ToString, 2, 1) = "," Then
                                 oib = oib.Replace(".", ",")
-                                novi_lejer = novi_lejer.Replace(".", ",")
+                                SKRAC = SKRAC.Replace(".", ",")
                                 nova_sirina = nova_sirina.Replace(".", ",")
                                 NOVA_VISINA = NOVA_VISINA.Replace(".", ",")
                                 NOVE_LIJEVA_KOTA = NOVE_LIJEVA_KOTA.Replace(".", ",")
                                 NOVE_DESNA_KOTA = NOVE_DESNA_KOTA.Replace(".", ",")
                             End If
 
-                            If novi_lejer = "TDID" And oib_r = oib Then
+                            If SKRAC = "TDID" And oib_r = oib Then
                                 DBText1.TextString = CStr(oReference.Position.Y - Y_KOORDINATA_DUB_ISKOPA)
                                 DBText1.TextString = Format(CDbl(DBText1.TextString), "0.00")
                             End If
@@ -360,10 +354,10 @@ Partial Module Module1_h
     End Function
 
     ''' <summary>
-    ''' Mirror of oib_cijevi_poslije that returns the entry before oib_m_poslje, with the same
+    ''' Mirror of oib_cijevi_poslije that returns the entry before oib_m_prije, with the same
     ''' "0ElneVo0" default.
     ''' </summary>
-    Public Function oib_cijevi_prije(oib_m_poslje As String, broj_s As String) As String
+    Public Function oib_cijevi_prije(oib_m_prije As String, broj_s As String) As String
 
         Dim acDoc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
         Dim acCurDb As Database = acDoc.Database
@@ -412,7 +406,7 @@ Partial Module Module1_h
                     For i As Integer = 0 To UBound(niz)
                         ' The first element has no predecessor, so it is skipped. Example:
                         ' "C1;M4;C2" with M4 gives "C1". Later matches overwrite earlier ones.
-                        If i <> 0 And niz(i) = oib_m_poslje Then oib_cijevi = niz(i - 1)
+                        If i <> 0 And niz(i) = oib_m_prije Then oib_cijevi = niz(i - 1)
                     Next
                 Next
             End If
