@@ -20,8 +20,6 @@ Partial Module Module1_h
         Dim acCurDb As Database
         acCurDb = doc.Database
 
-        Dim TEMP_TACKA As Point3d
-
         ' Earlier markers are erased in their own committed transaction before this one starts, so
         ' the new polyline is added to a drawing already cleared of them.
         brisi_POLY()
@@ -47,11 +45,8 @@ Partial Module Module1_h
                 acPoly.SetDatabaseDefaults(acCurDb)
                 acPoly.ColorIndex = BOJA_POLY
 
-                TEMP_TACKA = ZOOM1
-                acPts3d.Add(TEMP_TACKA)
-
-                TEMP_TACKA = ZOOM2
-                acPts3d.Add(TEMP_TACKA)
+                acPts3d.Add(ZOOM1)
+                acPts3d.Add(ZOOM2)
 
                 Dim nCnt As Integer
                 For nCnt = 0 To 1
@@ -175,10 +170,9 @@ Partial Module Module1_h
     End Sub
     ''' <summary>
     ''' Returns the point dDist away from pPt at angle dAng in radians, in the XY plane, keeping Z.
-    ''' Example: (1,2,5) at pi/2 and 3 gives (1,5,5) up to rounding. With no As clause, the result
-    ''' comes back as Object.
+    ''' Example: (1,2,5) at pi/2 and 3 gives (1,5,5) up to rounding.
     ''' </summary>
-    Function PolarPoint(ByVal pPt As Point3d, ByVal dAng As Double, ByVal dDist As Double)
+    Function PolarPoint(ByVal pPt As Point3d, ByVal dAng As Double, ByVal dDist As Double) As Point3d
         Return New Point3d _
            (pPt.X + (dDist * Math.Cos(dAng)), pPt.Y + (dDist * Math.Sin(dAng)), pPt.Z)
     End Function
@@ -259,9 +253,7 @@ Partial Module Module1_h
         ' reverse.
         JESU_LI_FLIP_FLOP = UTVRDIVANJE_FLIP_KANALA(broj_s)
 
-        If JESU_LI_FLIP_FLOP = "0" Then
-            OIBR = OIBR
-        Else
+        If JESU_LI_FLIP_FLOP <> "0" Then
             'flip flop obrni mi ga
             Dim ARO As String
             Dim P() As String
@@ -319,8 +311,8 @@ Partial Module Module1_h
 
         Dim L_COUNT As Integer
         Dim OIB_TIP As String
-        Dim NAZIV_VALUE As String
-        Dim CAPVALUE As String
+        Dim PODACI_POVRSINA As String
+        Dim KATEGORIJA As String
         ' Assigning the Integer 0 stores "0", which is returned when no line matches or none has
         ' "CIJEV" at item 2.
         OIB_TIP = 0
@@ -357,8 +349,8 @@ Partial Module Module1_h
                     Dim acEntity As Entity = acTrans.GetObject(
                         acObjId, OpenMode.ForRead)
                     L_COUNT = 0
-                    NAZIV_VALUE = "0"
-                    CAPVALUE = "0"
+                    PODACI_POVRSINA = "0"
+                    KATEGORIJA = "0"
                     Dim acXdata As ResultBuffer =
                         acEntity.GetXDataForApplication("ElneVo")
                     If acXdata Is Nothing Then
@@ -370,20 +362,20 @@ Partial Module Module1_h
                         ' Index 0 is the app name, so index 2 and index 25 are the items
                         ' SET_ESSxHIDRO holds in PODATAK2 and PODATAK25.
                         If L_COUNT = 2 Then
-                            CAPVALUE = rbItem.Value.ToString
+                            KATEGORIJA = rbItem.Value.ToString
                         End If
                         If L_COUNT = 25 Then
-                            NAZIV_VALUE = rbItem.Value.ToString
+                            PODACI_POVRSINA = rbItem.Value.ToString
                         End If
                         L_COUNT = L_COUNT + 1
                     Next
                     ' When several lines match, the last one with "CIJEV" decides the result. A
                     ' stored "0" and a missing value both come back as "0".
-                    If CAPVALUE = "CIJEV" Then
-                        If NAZIV_VALUE = "0" Then
+                    If KATEGORIJA = "CIJEV" Then
+                        If PODACI_POVRSINA = "0" Then
                             OIB_TIP = "0"
                         Else
-                            OIB_TIP = NAZIV_VALUE
+                            OIB_TIP = PODACI_POVRSINA
                         End If
                     End If
                 Next
