@@ -15,7 +15,6 @@ Partial Module Module1_h
     ''' globals.
     ''' </summary>
     Public Function ocitaj_podatke_CIJEV(ByVal oib_ob As String, ByVal lejer As String)
-        Dim POVRSINA As String = "0"
         Dim OIB As String = "0"
         Dim KATEGORIJA As String = "0"
         Dim ZONAOBJEKTA As String = "0"
@@ -66,7 +65,7 @@ Partial Module Module1_h
                 For Each ObjId In ObjIdColl
                     Dim acEnt As Entity = tr.GetObject(ObjId, OpenMode.ForRead)
                     If TypeOf acEnt Is Line Then
-                        Dim AC_GRANA_new As Line = acEnt
+                        Dim linija_cijevi As Line = acEnt
                         Dim Index As Integer = 0
                         Dim resbuf As ResultBuffer = acEnt.GetXDataForApplication("ElneVo")
                         ' Exit Function skips Commit, and the Using block still disposes the
@@ -183,17 +182,17 @@ Partial Module Module1_h
                             ' OIB is compared exactly as stored, with no separator normalization
                             ' applied.
                             If oib_ob = OIB Then
-                                Dim start_pt As Point3d = AC_GRANA_new.StartPoint
-                                Dim end_pt As Point3d = AC_GRANA_new.EndPoint
+                                Dim start_pt As Point3d = linija_cijevi.StartPoint
+                                Dim end_pt As Point3d = linija_cijevi.EndPoint
                                 ' Length is measured in the XY plane only, and Z is ignored. Start
                                 ' (0,0,5) and end (3,4,0) give 5.
                                 Dim D_x_X As Double = Math.Pow(start_pt.X - end_pt.X, 2)
                                 Dim D_y_Y As Double = Math.Pow(start_pt.Y - end_pt.Y, 2)
-                                Dim BEZ_SRA As Double = Math.Sqrt(D_x_X + D_y_Y)
+                                Dim duljina As Double = Math.Sqrt(D_x_X + D_y_Y)
                                 ' Math.Round rounds half to even, and ToString writes the current
                                 ' culture's separator, so 12.5 is stored as "12,5" in a comma
                                 ' culture.
-                                GLOBAL_DULJINA_CIJEVI = Math.Round(BEZ_SRA, 2).ToString
+                                GLOBAL_DULJINA_CIJEVI = Math.Round(duljina, 2).ToString
                                 ' The default is assigned after separator normalization, so it
                                 ' keeps "." separators whatever the culture. Only a value with no
                                 ' ";" is replaced.
@@ -209,7 +208,6 @@ Partial Module Module1_h
                                 GLOBAL_DN_ID_CIJEVI = XX_30
                                 GLOBAL_PODACI_PRORACUNA = XX_25
                                 GLOBAL_PAD_CIJEVI = XX_8
-                                Dim hvala As String = "0"
                                 Dim novi As String
 
                                 ' "ID" is the default. Only an XX_30 of exactly "OD" switches to
@@ -218,11 +216,6 @@ Partial Module Module1_h
                                 novi = "ID"
                                 If XX_30 = "ID" Then novi = "ID"
                                 If XX_30 = "OD" Then novi = "OD"
-                                If XX_30 = "ID" Or XX_30 = "OD" Then
-                                    hvala = XX_29
-                                Else
-                                    hvala = "0"
-                                End If
 
                                 If novi = "ID" Then GLOBAL_DN = DN_CIJEVI
                                 ' Under late binding both strings are converted to Double using
@@ -231,7 +224,6 @@ Partial Module Module1_h
                                 ' the result is "104,7". A non-numeric value in either field
                                 ' throws here.
                                 If novi = "OD" Then GLOBAL_DN = (DN_CIJEVI - XX_29).ToString
-                            Else
                             End If
                         End If
                     End If
@@ -240,14 +232,12 @@ Partial Module Module1_h
             TR.Commit()
             TR.Dispose()
         End Using
-Jump:
     End Function
     ''' <summary>
     ''' Same search as ocitaj_podatke_CIJEV, but only GLOBAL_PODACI_PRORACUNA is set. Length, DN,
     ''' material and the identifier list are left unchanged.
     ''' </summary>
     Public Function ocitaj_podatke_CIJEV_povrsina(ByVal oib_ob As String, ByVal lejer As String)
-        Dim POVRSINA As String = "0"
         Dim OIB As String = "0"
         Dim KATEGORIJA As String = "0"
         Dim ZONAOBJEKTA As String = "0"
@@ -294,7 +284,6 @@ Jump:
                 For Each ObjId In ObjIdColl
                     Dim acEnt As Entity = tr.GetObject(ObjId, OpenMode.ForRead)
                     If TypeOf acEnt Is Line Then
-                        Dim AC_GRANA_new As Line = acEnt
                         Dim Index As Integer = 0
                         Dim resbuf As ResultBuffer = acEnt.GetXDataForApplication("ElneVo")
                         ' Exit Function skips Commit and stops the search, and
@@ -402,7 +391,6 @@ Jump:
                                 ' because it is assigned after normalization.
                                 If InStr(1, XX_25, ";") = 0 Then XX_25 = "0;0;0;Asfalt;0.90;0;0;Trava;0.4;0;0;Krov;1;0;0;0;0;0"
                                 GLOBAL_PODACI_PRORACUNA = XX_25
-                            Else
                             End If
                         End If
                     End If
@@ -411,7 +399,6 @@ Jump:
             TR.Commit()
             TR.Dispose()
         End Using
-Jump:
     End Function
 #End Region
 End Module
