@@ -88,7 +88,7 @@ Partial Module Module1_h
                         ' The first TypedValue returned for an application is its registered name,
                         ' so index 1 is the first stored value: either a single channel number or
                         ' a ";"-separated list of them.
-                        If brojac = 1 Then BROD_KONCNA = (xDataValues.Value).ToString
+                        If brojac = 1 Then BROD_KONCNA = xDataValues.Value.ToString
                         brojac += 1
                     Next
                     ' Without ";" the value is treated as one channel number. Otherwise each part
@@ -131,7 +131,7 @@ Partial Module Module1_h
                                 Dim BROD_PT As String = ""
                                 Dim brojac11 As Double = 0
                                 For Each xDataValues1 In xData1
-                                    If brojac11 = 1 Then BROD_PT = (xDataValues1.Value).ToString
+                                    If brojac11 = 1 Then BROD_PT = xDataValues1.Value.ToString
                                     brojac11 += 1
                                 Next
 
@@ -141,24 +141,24 @@ Partial Module Module1_h
                                 ' channel, the transaction is dropped and the sub returns, leaving
                                 ' the trees partly filled.
                                 If InStr(1, BROD_PT, ";") = 0 Then MsgBox(Lista_Prijevod_Hidraulika(477) & PRONADI_BROJ, , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
-                                Dim stslist() As String = BROD_PT.Split(CType(";", Char))
-                                For iO As Integer = 0 To UBound(stslist)
+                                Dim okna_i_cijevi() As String = BROD_PT.Split(";"c)
+                                For iO As Integer = 0 To UBound(okna_i_cijevi)
                                     ' The value 2 keeps positions 0 and 1 out of the Mod tests, so
                                     ' they are checked only by the explicit iO = 0 and iO = 1
                                     ' conditions.
-                                    Dim fPOSTOJI_A As Double = 2
-                                    If iO >= 2 Then fPOSTOJI_A = iO Mod 2
-                                    If iO = 0 Or fPOSTOJI_A = 0 Then
-                                        If Left(stslist(iO), 1) <> "R" Then MsgBox(Lista_Prijevod_Hidraulika(477) & PRONADI_BROJ, , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
+                                    Dim parnost As Double = 2
+                                    If iO >= 2 Then parnost = iO Mod 2
+                                    If iO = 0 Or parnost = 0 Then
+                                        If Left(okna_i_cijevi(iO), 1) <> "R" Then MsgBox(Lista_Prijevod_Hidraulika(477) & PRONADI_BROJ, , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
                                     End If
-                                    If iO = 1 Or fPOSTOJI_A = 1 Then
-                                        If Left(stslist(iO), 1) <> "C" Then MsgBox(Lista_Prijevod_Hidraulika(477) & PRONADI_BROJ, , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
+                                    If iO = 1 Or parnost = 1 Then
+                                        If Left(okna_i_cijevi(iO), 1) <> "C" Then MsgBox(Lista_Prijevod_Hidraulika(477) & PRONADI_BROJ, , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
                                     End If
                                 Next
                                 ' When the number taken from the first token equals the channel's
                                 ' own number, the channel is a root and becomes a top node of both
                                 ' trees. Otherwise KOJI_BROJ is kept as its parent number.
-                                Dim KOJI_BROJ As String = vrati_broj_lejera_ro(stslist(0))
+                                Dim KOJI_BROJ As String = vrati_broj_lejera_ro(okna_i_cijevi(0))
                                 If PRONADI_BROJ = KOJI_BROJ Then
                                     BROJ_PRVI_list.Add(KOJI_BROJ)
                                     For iI As Integer = 0 To LISTA_BROJEVA.Count - 1
@@ -187,13 +187,13 @@ Partial Module Module1_h
 
                         End If
                     Else
-                        Dim lstsasl() As String = BROD_KONCNA.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
-                        For i1 As Integer = 0 To UBound(lstsasl)
+                        Dim brojevi_kanala() As String = BROD_KONCNA.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+                        For i1 As Integer = 0 To UBound(brojevi_kanala)
                             Dim idCol3 As ObjectIdCollection = New ObjectIdCollection
 
                             Dim values2(1) As TypedValue
                             values2.SetValue(New TypedValue(DxfCode.Start, "Circle,"), 0)
-                            values2.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL" & lstsasl(i1)), 1)
+                            values2.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL" & brojevi_kanala(i1)), 1)
 
                             Dim selectionFilter2 As SelectionFilter = New SelectionFilter(values2)
 
@@ -214,7 +214,7 @@ Partial Module Module1_h
 
                                 Dim brojac2 As Double = 0
                                 Dim xDataValues2 As TypedValue
-                                Dim xData2 As ResultBuffer = acEnt2.GetXDataForApplication("ElneVo_KANAL" & lstsasl(i1))
+                                Dim xData2 As ResultBuffer = acEnt2.GetXDataForApplication("ElneVo_KANAL" & brojevi_kanala(i1))
                                 If xData2 Is Nothing Then
                                     acTr.Dispose()
                                     Exit Sub
@@ -222,23 +222,23 @@ Partial Module Module1_h
                                 Dim BROD_PT As String = ""
                                 Dim brojac21 As Double = 0
                                 For Each xDataValues2 In xData2
-                                    If brojac21 = 1 Then BROD_PT = (xDataValues2.Value).ToString
+                                    If brojac21 = 1 Then BROD_PT = xDataValues2.Value.ToString
                                     brojac21 += 1
                                 Next
-                                If InStr(1, BROD_PT, ";") = 0 Then MsgBox(Lista_Prijevod_Hidraulika(477) & lstsasl(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
-                                Dim st() As String = BROD_PT.Split(CType(";", Char))
-                                For iO As Integer = 0 To UBound(st)
-                                    Dim fPOSTOJI_A As Double = 2
-                                    If iO >= 2 Then fPOSTOJI_A = iO Mod 2
-                                    If iO = 0 Or fPOSTOJI_A = 0 Then
-                                        If Left(st(iO), 1) <> "R" Then MsgBox(Lista_Prijevod_Hidraulika(477) & lstsasl(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
+                                If InStr(1, BROD_PT, ";") = 0 Then MsgBox(Lista_Prijevod_Hidraulika(477) & brojevi_kanala(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
+                                Dim okna_i_cijevi() As String = BROD_PT.Split(";"c)
+                                For iO As Integer = 0 To UBound(okna_i_cijevi)
+                                    Dim parnost As Double = 2
+                                    If iO >= 2 Then parnost = iO Mod 2
+                                    If iO = 0 Or parnost = 0 Then
+                                        If Left(okna_i_cijevi(iO), 1) <> "R" Then MsgBox(Lista_Prijevod_Hidraulika(477) & brojevi_kanala(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
                                     End If
-                                    If iO = 1 Or fPOSTOJI_A = 1 Then
-                                        If Left(st(iO), 1) <> "C" Then MsgBox(Lista_Prijevod_Hidraulika(477) & lstsasl(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
+                                    If iO = 1 Or parnost = 1 Then
+                                        If Left(okna_i_cijevi(iO), 1) <> "C" Then MsgBox(Lista_Prijevod_Hidraulika(477) & brojevi_kanala(i1), , "ElneVo - Upozorenje") : acTr.Dispose() : Exit Sub
                                     End If
                                 Next
-                                Dim KOJI_BROJ As String = vrati_broj_lejera_ro(st(0))
-                                If lstsasl(i1) = KOJI_BROJ Then
+                                Dim KOJI_BROJ As String = vrati_broj_lejera_ro(okna_i_cijevi(0))
+                                If brojevi_kanala(i1) = KOJI_BROJ Then
                                     BROJ_PRVI_list.Add(KOJI_BROJ)
 
 
@@ -255,11 +255,11 @@ Partial Module Module1_h
                                     Next
                                 Else
 
-                                    IME_DRUGI_list.Add(lstsasl(i1))
+                                    IME_DRUGI_list.Add(brojevi_kanala(i1))
                                     SVE_IME_LISTA_L3.Add(KOJI_BROJ)
 
                                     For iI1 As Integer = 0 To LISTA_BROJEVA.Count - 1
-                                        If lstsasl(i1) = LISTA_BROJEVA.Item(iI1) Then
+                                        If brojevi_kanala(i1) = LISTA_BROJEVA.Item(iI1) Then
                                             SVE_IME_LISTA_L.Add(LISTA_IMENA.Item(iI1))
                                         End If
                                     Next
@@ -321,17 +321,16 @@ Partial Module Module1_h
         ' The removal positions are in ascending order, and each RemoveAt shifts later items down
         ' by one, so the number already removed is subtracted. Example: positions 1 and 3 remove
         ' index 1, then index 3 - 1 = 2.
-        Dim ddeeee As Double = 0
+        Dim broj_uklonjenih As Double = 0
         If POZICIJE_POBRISANIH.Count > 0 Then
             For ii As Integer = 0 To POZICIJE_POBRISANIH.Count - 1
-                IME_DRUGI_list.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                SVE_IME_LISTA_L.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                SVE_IME_LISTA_L3.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                ddeeee += 1
+                IME_DRUGI_list.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                SVE_IME_LISTA_L.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                SVE_IME_LISTA_L3.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                broj_uklonjenih += 1
             Next
         End If
 
-        Dim dei As Double = 0
         POZICIJE_POBRISANIH.Clear()
 
         ' neg starts above zero only so the loop runs once. After that it holds the number of
@@ -346,14 +345,14 @@ Partial Module Module1_h
                     If SVE_IME_LISTA_L1(i1) = SVE_IME_LISTA_L3(i) Then
                         ' Nodes.Find searches all levels by Name, which is why every child node
                         ' gets its channel name as Name. Only the first match receives the child.
-                        Dim tnjauhj() As TreeNode = frm_H.TreeView2.Nodes.Find(SVE_IME_LISTA_L2(i1), True)
+                        Dim roditelji2() As TreeNode = frm_H.TreeView2.Nodes.Find(SVE_IME_LISTA_L2(i1), True)
                         Dim myTreeNode As New TreeNode(SVE_IME_LISTA_L(i))
                         myTreeNode.Name = SVE_IME_LISTA_L(i)
-                        tnjauhj(0).Nodes.Add(myTreeNode)
-                        Dim tnjauhj0() As TreeNode = frm_H.TreeView1.Nodes.Find(SVE_IME_LISTA_L2(i1), True)
+                        roditelji2(0).Nodes.Add(myTreeNode)
+                        Dim roditelji1() As TreeNode = frm_H.TreeView1.Nodes.Find(SVE_IME_LISTA_L2(i1), True)
                         Dim myTreeNode0 As New TreeNode(SVE_IME_LISTA_L(i))
                         myTreeNode0.Name = SVE_IME_LISTA_L(i)
-                        tnjauhj0(0).Nodes.Add(myTreeNode0)
+                        roditelji1(0).Nodes.Add(myTreeNode0)
 
                         SVE_IME_LISTA_L1.Add(IME_DRUGI_list(i))
                         SVE_IME_LISTA_L2.Add(SVE_IME_LISTA_L(i))
@@ -363,14 +362,14 @@ Partial Module Module1_h
                     End If
                 Next
             Next
-            ddeeee = 0
+            broj_uklonjenih = 0
             neg = POZICIJE_POBRISANIH.Count
             If POZICIJE_POBRISANIH.Count > 0 Then
                 For ii As Integer = 0 To POZICIJE_POBRISANIH.Count - 1
-                    IME_DRUGI_list.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                    SVE_IME_LISTA_L.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                    SVE_IME_LISTA_L3.RemoveAt(POZICIJE_POBRISANIH(ii) - ddeeee)
-                    ddeeee += 1
+                    IME_DRUGI_list.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                    SVE_IME_LISTA_L.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                    SVE_IME_LISTA_L3.RemoveAt(POZICIJE_POBRISANIH(ii) - broj_uklonjenih)
+                    broj_uklonjenih += 1
                 Next
             End If
 
@@ -401,7 +400,7 @@ Partial Module Module1_h
 
 
         frm_H.ListView1.Items.Clear()
-        Dim dei1 As Double = 0
+        Dim broj_cijevi As Double = 0
         ' Two consecutive manhole entries with the same channel name form one pipe. Example: names
         ' A, A, A, B give rows 1 (0–1) and 2 (1–2). The guard stops at the last entry, which has
         ' no successor.
@@ -410,13 +409,12 @@ Partial Module Module1_h
                 If LISTA_IMENA_OKNA_IMENA.Item(i1) = KOJI_BRPT Then
                     If LISTA_IMENA_OKNA_IMENA.Item(i1 + 1) = KOJI_BRPT Then
                         ' ZOOM1 and ZOOM2 keep the end points of the first pipe only.
-                        If dei1 = 0 Then
+                        If broj_cijevi = 0 Then
                             ZOOM1 = LISTA_TOCAKA_OKNA.Item(i1)
                             ZOOM2 = LISTA_TOCAKA_OKNA.Item(i1 + 1)
                         End If
-                        dei1 += 1
-                        Dim li1 As New ListViewItem
-                        li1 = frm_H.ListView1.Items.Add(dei1.ToString)
+                        broj_cijevi += 1
+                        Dim li1 As ListViewItem = frm_H.ListView1.Items.Add(broj_cijevi.ToString)
                         li1.SubItems.Add(LISTA_IMENA_OKNA.Item(i1))
                         li1.SubItems.Add(LISTA_IMENA_OKNA.Item(i1 + 1))
                         ' The row keeps the index of its first manhole in LISTA_TOCAKA_OKNA.
@@ -469,7 +467,7 @@ Partial Module Module1_h
         If Microsoft.VisualBasic.Mid(resenje.ToString, 2, 1) = "," Then
             STRING_MORFO = STRING_MORFO.Replace(".", ",")
         End If
-        Dim DODAJ_MORFOLOGIJU() As String = STRING_MORFO.Split(CType(";", Char))
+        Dim DODAJ_MORFOLOGIJU() As String = STRING_MORFO.Split(";"c)
         ' Field positions map to fixed controls. A shorter string leaves the remaining controls
         ' unchanged, and fields beyond 17 are ignored.
         For R As Integer = 0 To UBound(DODAJ_MORFOLOGIJU)
