@@ -7,20 +7,20 @@ Partial Module Module1_h
 
     ''' <summary>
     ''' Finds the first block whose xdata marks it as an inspection manhole for oib_ob, records its
-    ''' insertion point and returns its OPCINA value (xdata entry 5). No As clause, so the result is
-    ''' an Object: a String on a match, "0" when nothing matches, and False when a selected block
-    ''' has no ElneVo xdata.
+    ''' insertion point and returns its name, NAZIV_OKNA (xdata entry 5). No As clause, so the
+    ''' result is an Object: a String on a match, "0" when nothing matches, and False when a
+    ''' selected block has no ElneVo xdata.
     ''' </summary>
     Public Function SAZNAJ_IME_RO_A(oib_ob As String, broj_s As String)
 
         ' Each field stays "0" when the xdata has fewer entries than its index. A match with no
         ' entry 5 therefore also returns "0", the same value as no match.
         Dim BOJA_RAZMAK_OKVIRA As String = "0"
-        Dim SLOVENIJA_OIB_ZA_EU As String = "0"
-        Dim SLOVENIJA_PDV_BROJ_ZA_EU As String = "0"
+        Dim OIB_OKNA As String = "0"
+        Dim VRSTA_OKNA As String = "0"
         Dim BROJ_BLOKA As String = "0"
         Dim VRSTA_OBJEKTA As String = "0"
-        Dim OPCINA As String = "0"
+        Dim NAZIV_OKNA As String = "0"
         Dim KATASTARSKA_OPCINA As String = "0"
         Dim OZNACAVANJE_PREDMETA As String = "0"
         Dim OZNACAVANJE_UROCKA As String = "0"
@@ -78,9 +78,9 @@ Partial Module Module1_h
                         ' start at index 1.
                         Dim i As Integer = 0
                         ' The fields that are tested and returned start from "0" for each block.
-                        SLOVENIJA_OIB_ZA_EU = "0"
-                        SLOVENIJA_PDV_BROJ_ZA_EU = "0"
-                        OPCINA = "0"
+                        OIB_OKNA = "0"
+                        VRSTA_OKNA = "0"
+                        NAZIV_OKNA = "0"
                         ' This gets the Xdata for only one application.
 
                         Dim rbXdata As ResultBuffer = entity.GetXDataForApplication("ElneVo")
@@ -96,10 +96,10 @@ Partial Module Module1_h
                         ' Maps buffer position to field. Entries after index 30 are ignored.
                         For Each v As TypedValue In rbXdata
                             If i = 1 Then
-                                SLOVENIJA_OIB_ZA_EU = v.Value.ToString()
+                                OIB_OKNA = v.Value.ToString()
                             End If
                             If i = 2 Then
-                                SLOVENIJA_PDV_BROJ_ZA_EU = v.Value.ToString()
+                                VRSTA_OKNA = v.Value.ToString()
                             End If
                             If i = 3 Then
                                 BROJ_BLOKA = v.Value.ToString()
@@ -108,7 +108,7 @@ Partial Module Module1_h
                                 VRSTA_OBJEKTA = v.Value.ToString()
                             End If
                             If i = 5 Then
-                                OPCINA = v.Value.ToString()
+                                NAZIV_OKNA = v.Value.ToString()
                             End If
                             If i = 6 Then
                                 KATASTARSKA_OPCINA = v.Value.ToString()
@@ -196,12 +196,12 @@ Partial Module Module1_h
                         Dim ULAZNI_BROJ As Double = 0.6
 
                         If Mid(ULAZNI_BROJ.ToString, 2, 1) = "." Then
-                            ' Index 1 (SLOVENIJA_OIB_ZA_EU) is not converted, so the oib_ob
+                            ' Index 1 (OIB_OKNA) is not converted, so the oib_ob
                             ' comparison below uses its raw text.
-                            SLOVENIJA_PDV_BROJ_ZA_EU = SLOVENIJA_PDV_BROJ_ZA_EU.Replace(",", ".")
+                            VRSTA_OKNA = VRSTA_OKNA.Replace(",", ".")
                             BROJ_BLOKA = BROJ_BLOKA.Replace(",", ".")
                             VRSTA_OBJEKTA = VRSTA_OBJEKTA.Replace(",", ".")
-                            OPCINA = OPCINA.Replace(",", ".")
+                            NAZIV_OKNA = NAZIV_OKNA.Replace(",", ".")
                             KATASTARSKA_OPCINA = KATASTARSKA_OPCINA.Replace(",", ".")
                             OZNACAVANJE_PREDMETA = OZNACAVANJE_PREDMETA.Replace(",", ".")
                             OZNACAVANJE_UROCKA = OZNACAVANJE_UROCKA.Replace(",", ".")
@@ -232,10 +232,10 @@ Partial Module Module1_h
                         ' With any other separator, neither block runs and the values keep their
                         ' original text.
                         If Mid(ULAZNI_BROJ.ToString, 2, 1) = "," Then
-                            SLOVENIJA_PDV_BROJ_ZA_EU = SLOVENIJA_PDV_BROJ_ZA_EU.Replace(".", ",")
+                            VRSTA_OKNA = VRSTA_OKNA.Replace(".", ",")
                             BROJ_BLOKA = BROJ_BLOKA.Replace(".", ",")
                             VRSTA_OBJEKTA = VRSTA_OBJEKTA.Replace(".", ",")
-                            OPCINA = OPCINA.Replace(".", ",")
+                            NAZIV_OKNA = NAZIV_OKNA.Replace(".", ",")
                             KATASTARSKA_OPCINA = KATASTARSKA_OPCINA.Replace(".", ",")
                             OZNACAVANJE_PREDMETA = OZNACAVANJE_PREDMETA.Replace(".", ",")
                             OZNACAVANJE_UROCKA = OZNACAVANJE_UROCKA.Replace(".", ",")
@@ -265,13 +265,13 @@ Partial Module Module1_h
                         ' Both tests are exact, case-sensitive string matches. "REVIZIJSKO OKNO"
                         ' contains no separator, so the conversion above cannot change whether it
                         ' matches. Only the first matching block is used.
-                        If SLOVENIJA_PDV_BROJ_ZA_EU = "REVIZIJSKO OKNO" And oib_ob = SLOVENIJA_OIB_ZA_EU Then
+                        If VRSTA_OKNA = "REVIZIJSKO OKNO" And oib_ob = OIB_OKNA Then
 
                             LISTA_TOCAKA_OKNA.Add(acBlkRef.Position)
                             ' Returning here leaves the Using block without Commit, so the
                             ' transaction is disposed uncommitted. Every object in it was opened
                             ' ForRead.
-                            Return OPCINA
+                            Return NAZIV_OKNA
 
                         End If
                     End If
