@@ -15,8 +15,6 @@ Partial Module Module1_h
 
     Sub ispuni_LISTE_kanalima()
 
-        Dim item As New System.Windows.Forms.ListViewItem
-
         Dim acDoc As Document = Application.DocumentManager.MdiActiveDocument
         Dim acCurDb As Database = acDoc.Database
 
@@ -217,7 +215,7 @@ Partial Module Module1_h
                                 End If
 
                                 ' provjeri postoji li bilo koji U
-                                Dim UU As Integer = 0
+                                Dim postoji_U As Integer = 0
                                 Using acTrans_U As Transaction = acCurDb.TransactionManager.StartTransaction()
 
                                     Dim selectedObjectIds_U As New Autodesk.AutoCAD.DatabaseServices.ObjectIdCollection
@@ -230,7 +228,7 @@ Partial Module Module1_h
                                     acSSPrompt_U = ed_15.SelectAll(acSelFtr_U)
 
                                     If acSSPrompt_U.Status = PromptStatus.OK Then
-                                        UU = 1
+                                        postoji_U = 1
                                     End If
                                     acTrans_U.Dispose()
                                 End Using
@@ -246,7 +244,7 @@ Partial Module Module1_h
 
                                 ' An empty result splits into one empty string. Left of it is "",
                                 ' so no manhole is added.
-                                Dim Oib As String() = NP.Split(CType(";", Char))
+                                Dim Oib As String() = NP.Split(";"c)
 
 
                                 For oi As Integer = 0 To UBound(Oib)
@@ -270,17 +268,17 @@ Partial Module Module1_h
 
                         Else 'mjesoviti kanal
 
-                            Dim OBiBi() As String
+                            Dim brojevi_kanala() As String
                             ' For example, "3;7" gives {"3", "7"}. As in the single-number
                             ' branch, empty parts are skipped, so "3;" gives only {"3"}.
-                            OBiBi = rez_15.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+                            brojevi_kanala = rez_15.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                             ' The body repeats the single-number branch for each part, so changes
                             ' to one branch need to be made in the other as well.
-                            For oo_15 As Integer = 0 To UBound(OBiBi)
+                            For oo_15 As Integer = 0 To UBound(brojevi_kanala)
 
                                 'ISPUNI
-                                Dim ID_kanala As String = "Kanal_" & OBiBi(oo_15)
+                                Dim ID_kanala As String = "Kanal_" & brojevi_kanala(oo_15)
                                 Dim Tip_k As String = "Mjesoviti"
                                 Dim Tip_sache As String = "0"
 
@@ -289,7 +287,7 @@ Partial Module Module1_h
                                 Dim selectedObjectIds_11 As New Autodesk.AutoCAD.DatabaseServices.ObjectIdCollection
                                 Dim acTypValAr_11(1) As Autodesk.AutoCAD.DatabaseServices.TypedValue
                                 acTypValAr_11.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.Start, "Circle,"), 0)
-                                acTypValAr_11.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL_POSTAVKE_" & OBiBi(oo_15)), 1)
+                                acTypValAr_11.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL_POSTAVKE_" & brojevi_kanala(oo_15)), 1)
                                 Dim acSelFtr_11 As New Autodesk.AutoCAD.EditorInput.SelectionFilter(acTypValAr_11)
                                 Dim ed_11 As Autodesk.AutoCAD.EditorInput.Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
                                 Dim acSSPrompt_11 As Autodesk.AutoCAD.EditorInput.PromptSelectionResult
@@ -304,7 +302,7 @@ Partial Module Module1_h
 
                                         Dim oo_11 As Integer = 0
 
-                                        Dim acXDt_11 As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = entity_11.GetXDataForApplication("ElneVo_KANAL_POSTAVKE_" & OBiBi(oo_15))
+                                        Dim acXDt_11 As Autodesk.AutoCAD.DatabaseServices.ResultBuffer = entity_11.GetXDataForApplication("ElneVo_KANAL_POSTAVKE_" & brojevi_kanala(oo_15))
                                         If acXDt_11 Is Nothing Then
                                             acTrans.Dispose()
                                             Return
@@ -353,11 +351,11 @@ Partial Module Module1_h
                                     acRegAppTbl_1 = acTrans.GetObject(acCurDb.RegAppTableId,
                                                                      OpenMode.ForRead)
 
-                                    If acRegAppTbl_1.Has("ElneVo_KANAL_POSTAVKE_" & OBiBi(oo_15)) = False Then
+                                    If acRegAppTbl_1.Has("ElneVo_KANAL_POSTAVKE_" & brojevi_kanala(oo_15)) = False Then
                                         acRegAppTbl_1.UpgradeOpen()
                                         Dim acRegAppTblRec_1 As New RegAppTableRecord
 
-                                        acRegAppTblRec_1.Name = "ElneVo_KANAL_POSTAVKE_" & OBiBi(oo_15)
+                                        acRegAppTblRec_1.Name = "ElneVo_KANAL_POSTAVKE_" & brojevi_kanala(oo_15)
                                         acRegAppTbl_1.Add(acRegAppTblRec_1)
                                         acTrans.AddNewlyCreatedDBObject(acRegAppTblRec_1, True)
                                     End If
@@ -373,7 +371,7 @@ Partial Module Module1_h
 
                                     Dim FF_1(3) As TypedValue
 
-                                    FF_1.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL_POSTAVKE_" & OBiBi(oo_15)), 0)
+                                    FF_1.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ElneVo_KANAL_POSTAVKE_" & brojevi_kanala(oo_15)), 0)
 
                                     FF_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, ID_kanala), 1)
                                     FF_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, Tip_k), 2)
@@ -386,34 +384,34 @@ Partial Module Module1_h
                                 End If
 
                                 ' provjeri postoji li bilo koji U
-                                Dim UU As Integer = 0
+                                Dim postoji_U As Integer = 0
                                 Using acTrans_U As Transaction = acCurDb.TransactionManager.StartTransaction()
 
                                     Dim selectedObjectIds_U As New Autodesk.AutoCAD.DatabaseServices.ObjectIdCollection
                                     Dim acTypValAr_U(1) As Autodesk.AutoCAD.DatabaseServices.TypedValue
                                     acTypValAr_U.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.Start, "Circle,"), 0)
-                                    acTypValAr_U.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName, "ElneVo_U" & OBiBi(oo_15)), 1)
+                                    acTypValAr_U.SetValue(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName, "ElneVo_U" & brojevi_kanala(oo_15)), 1)
                                     Dim acSelFtr_U As New SelectionFilter(acTypValAr_U)
                                     Dim ed_U As Editor = Application.DocumentManager.MdiActiveDocument.Editor
                                     Dim acSSPrompt_U As PromptSelectionResult
                                     acSSPrompt_U = ed_15.SelectAll(acSelFtr_U)
 
                                     If acSSPrompt_U.Status = PromptStatus.OK Then
-                                        UU = 1
+                                        postoji_U = 1
                                     End If
                                     acTrans_U.Dispose()
                                 End Using
                                 '------------------------------------------------
-                                LISTA_BROJEVA.Add(OBiBi(oo_15))
+                                LISTA_BROJEVA.Add(brojevi_kanala(oo_15))
                                 LISTA_IMENA.Add(ID_kanala)
                                 LISTA_TIPA.Add(Tip_k)
 
                                 '------------------------------------------------
                                 'NADJI OKNA!!!!!
                                 Dim NP As String
-                                NP = oibovi_postojeceg_kanala(OBiBi(oo_15))
+                                NP = oibovi_postojeceg_kanala(brojevi_kanala(oo_15))
 
-                                Dim Oib As String() = NP.Split(CType(";", Char))
+                                Dim Oib As String() = NP.Split(";"c)
 
 
                                 For oi As Integer = 0 To UBound(Oib)
@@ -421,7 +419,7 @@ Partial Module Module1_h
                                     If Left(Oib(oi), 1) = "R" Then
 
                                         'ISPUNI LISTU OKNA
-                                        Dim IME_RO As String = CStr(SAZNAJ_IME_RO_A(Oib(oi), OBiBi(oo_15)))
+                                        Dim IME_RO As String = CStr(SAZNAJ_IME_RO_A(Oib(oi), brojevi_kanala(oo_15)))
                                         LISTA_IMENA_OKNA_IMENA.Add(ID_kanala)
                                         LISTA_IMENA_OKNA.Add(IME_RO)
                                     End If
