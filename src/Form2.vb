@@ -581,10 +581,10 @@ Public Class Form2
                 ' Its column 20 starts as Nothing, which CDbl reads as 0.
                 If DataGridView1.Rows(zadnja_ + 1).Cells(3).Value = "" Then DataGridView1.Rows(zadnja_ + 1).Cells(3).Value = "0"
                 DataGridView1.Rows(r).DefaultCellStyle.BackColor = Color.Aqua
-                Dim minimalna As Double
+                Dim duljina_kanala As Double
                 For p = m_ To zadnja_
-                    minimalna = CDbl(DataGridView1.Rows(zadnja_ + 1).Cells(3).Value) + CDbl(DataGridView1.Rows(p).Cells(3).Value)
-                    DataGridView1.Rows(zadnja_ + 1).Cells(3).Value = minimalna.ToString
+                    duljina_kanala = CDbl(DataGridView1.Rows(zadnja_ + 1).Cells(3).Value) + CDbl(DataGridView1.Rows(p).Cells(3).Value)
+                    DataGridView1.Rows(zadnja_ + 1).Cells(3).Value = duljina_kanala.ToString
                     DataGridView1.Rows(p).Cells(18).Value = "0"
                     Dim kumulativna_bocna As Double
                     kumulativna_bocna = CDbl(DataGridView1.Rows(p).Cells(8).Value) + CDbl(DataGridView1.Rows(p).Cells(11).Value) + CDbl(DataGridView1.Rows(p).Cells(16).Value) + CDbl(DataGridView1.Rows(p).Cells(18).Value) + CDbl(DataGridView1.Rows(p).Cells(19).Value)
@@ -639,17 +639,17 @@ Public Class Form2
                                     ' already stored there. This lets column 18 later show both
                                     ' together.
                                     Lista_Kon_dotok_f2_UKUPNO(DataGridView1.Rows.Count - 1 - p) = CDbl(Lista_Kon_dotok_f2_UKUPNO(DataGridView1.Rows.Count - 1 - p)) + CDbl(DataGridView1.Rows(r).Cells(20).Value)
-                                    Dim EDIT_MINIMALNA As Double
-                                    EDIT_MINIMALNA = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
-                                    DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value = EDIT_MINIMALNA.ToString
+                                    Dim bocni_s_pritokom As Double
+                                    bocni_s_pritokom = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
+                                    DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value = bocni_s_pritokom.ToString
                                     ' Walks down from the receiving row to the first marker, which
                                     ' closes the receiving channel, and adds the branch flow to
                                     ' that channel's total.
                                     For r2 = DataGridView1.Rows.Count - 1 - p To DataGridView1.Rows.Count - 1
                                         If DataGridView1.Rows(r2).Cells(0).Value = Lista_Prijevod_Hidraulika(98) Then
-                                            Dim KUMULATIVNAAA As Double
-                                            KUMULATIVNAAA = CDbl(DataGridView1.Rows(r2).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
-                                            DataGridView1.Rows(r2).Cells(20).Value = KUMULATIVNAAA.ToString
+                                            Dim kumulativna_kanala As Double
+                                            kumulativna_kanala = CDbl(DataGridView1.Rows(r2).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
+                                            DataGridView1.Rows(r2).Cells(20).Value = kumulativna_kanala.ToString
                                             Exit For
                                         End If
                                     Next
@@ -672,14 +672,14 @@ Public Class Form2
                                     If DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(2).Value = DataGridView1.Rows(r - 1).Cells(1).Value Then
                                         DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value = DataGridView1.Rows(r).Cells(20).Value
                                         Lista_Kon_dotok_f2_UKUPNO(DataGridView1.Rows.Count - 1 - p) = CDbl(Lista_Kon_dotok_f2_UKUPNO(DataGridView1.Rows.Count - 1 - p)) + CDbl(DataGridView1.Rows(r).Cells(20).Value)
-                                        Dim EDIT_MINIMALNA As Double
-                                        EDIT_MINIMALNA = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
-                                        DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value = EDIT_MINIMALNA.ToString
+                                        Dim bocni_s_pritokom As Double
+                                        bocni_s_pritokom = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
+                                        DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(20).Value = bocni_s_pritokom.ToString
                                         For r2 = DataGridView1.Rows.Count - 1 - p To DataGridView1.Rows.Count - 1
                                             If DataGridView1.Rows(r2).Cells(0).Value = Lista_Prijevod_Hidraulika(98) Then
-                                                Dim KUMULATIVNAAA As Double
-                                                KUMULATIVNAAA = CDbl(DataGridView1.Rows(r2).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
-                                                DataGridView1.Rows(r2).Cells(20).Value = KUMULATIVNAAA.ToString
+                                                Dim kumulativna_kanala As Double
+                                                kumulativna_kanala = CDbl(DataGridView1.Rows(r2).Cells(20).Value) + CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1 - p).Cells(18).Value)
+                                                DataGridView1.Rows(r2).Cells(20).Value = kumulativna_kanala.ToString
                                                 Exit For
                                             End If
                                         Next
@@ -775,9 +775,9 @@ Public Class Form2
                                     Else
                                         Dim splitano() As String
                                         splitano = xxx.Split(";")
-                                        Dim ubooundddddddddddd As Integer
-                                        ubooundddddddddddd = UBound(splitano)
-                                        For g = 0 To ubooundddddddddddd
+                                        Dim ubound_splitano As Integer
+                                        ubound_splitano = UBound(splitano)
+                                        For g = 0 To ubound_splitano
                                             If splitano(g) = DataGridView1.Rows(r_D_traka).Cells(0).Value Then
                                                 If CDbl(DataGridView1.Rows(r_D_traka).Cells(23).Value) > MINIMALNI_PROFIL_CIJEVI Then
                                                     MINIMALNI_PROFIL_CIJEVI = CDbl(DataGridView1.Rows(r_D_traka).Cells(23).Value)
@@ -822,8 +822,6 @@ PONOVI:
                             ' value back when the pipe is enlarged.
                             If Lista_ID_OD_cijevi_f2(r_D2) = "OD" Then
                                 ODGOVOR_profil = (ODGOVOR_profil - 2 * debljina_stjenke).ToString
-                            Else
-                                ODGOVOR_profil = ODGOVOR_profil
                             End If
                             DataGridView1.Rows(r_D2).Cells(23).Value = ODGOVOR_profil  'CIJEVI SU ID - NAZIVLJU SE PREMA OD ZBOG ODZRAČNE 22.2.2016.
                         End If
@@ -849,8 +847,8 @@ PONOVI:
                     Dim pad_ As Double
                     Dim hrapavost_ As Double
                     Dim promjer_ As Double
-                    Dim visina_vodenog_stupca_u_cijevi_ As Double
-                    Dim presjek_cijevi_ As Double
+                    Dim brzina_puta_promjer_ As Double
+                    Dim reynoldsov_broj_ As Double
                     Dim Lambda_ As Double
                     Dim formula_1_ As Double
                     Dim formula_lijevog_dijela_ As Double
@@ -879,11 +877,11 @@ PONOVI:
                     For k_ = 1 To 100
                         If Math.Abs(delta_) > 0.00001 Then
                             sr_ = (l_ + u_) / 2
-                            visina_vodenog_stupca_u_cijevi_ = sr_ * promjer_
-                            ' presjek_cijevi_ is the Reynolds number v·D/ν, with the kinematic
+                            brzina_puta_promjer_ = sr_ * promjer_
+                            ' reynoldsov_broj_ is v·D/ν, with the kinematic
                             ' viscosity of water taken as 1.31e-6 m²/s; scaling by 1000000 and
                             ' dividing by 1.31 applies that value.
-                            presjek_cijevi_ = visina_vodenog_stupca_u_cijevi_ * 1000000 / 1.31
+                            reynoldsov_broj_ = brzina_puta_promjer_ * 1000000 / 1.31
                             ' Lambda_ is the friction factor that the trial velocity implies
                             ' through Darcy-Weisbach, J = λ·v²/(2g·D), with 19.62 as 2g. A
                             ' negative slope would make it negative and its square root NaN, which
@@ -896,7 +894,7 @@ PONOVI:
                             ' as the velocity rises. A negative difference therefore means the
                             ' trial velocity is too high and becomes the upper bound.
                             formula_lijevog_dijela_ = 10 ^ (-1 / (2 * Math.Sqrt(Lambda_)))
-                            formula_desnog_dijela_jedan_ = presjek_cijevi_ * Math.Sqrt(Lambda_)
+                            formula_desnog_dijela_jedan_ = reynoldsov_broj_ * Math.Sqrt(Lambda_)
                             formula_desnog_dijela_dva_ = 2.51 / (formula_desnog_dijela_jedan_)
                             formula_desnog_dijela_3_ = hrapavost_ / (promjer_ * 3.71)
                             formula_desnog_dijela_ = formula_desnog_dijela_dva_ + formula_desnog_dijela_3_
@@ -913,24 +911,24 @@ PONOVI:
                         Else
                         End If
                     Next k_
-                    Dim output_visina_ As Double
-                    Dim output_visina_string As String
+                    Dim brzina_puna_ As Double
+                    Dim brzina_puna_string As String
                     ' The velocity is rounded to 3 decimals before the full-pipe flow is derived
                     ' from it, so the displayed Qmax and velocity are consistent with each other.
-                    output_visina_ = Math.Round(sr_, 3)
-                    output_visina_string = output_visina_.ToString
-                    Dim output_povrsina As Double
-                    Dim output_povrsina_string As String
+                    brzina_puna_ = Math.Round(sr_, 3)
+                    brzina_puna_string = brzina_puna_.ToString
+                    Dim protok_puni As Double
+                    Dim protok_puni_string As String
                     ' Full-pipe flow in l/s: v·π·D²/4 in m³/s times 1000. Continuing the example,
                     ' 1.215 · 3.14159 · 0.09 / 4 · 1000 ≈ 85.9 l/s.
-                    output_povrsina = Math.Round(output_visina_ * (promjer_ ^ 2) * 3.14159 * 1000 / 4, 3)
-                    output_povrsina_string = output_povrsina.ToString
+                    protok_puni = Math.Round(brzina_puna_ * (promjer_ ^ 2) * 3.14159 * 1000 / 4, 3)
+                    protok_puni_string = protok_puni.ToString
                     '22.04.2016.
                     If KORISITI_AUTOMATSKO_DIMENZIONIRANJE = 1 Then
                         Dim vrijednost_Qs As Double
                         vrijednost_Qs = DataGridView1.Rows(r_D2).Cells(21).Value
                         Dim omjer_Q_max__ As Double
-                        omjer_Q_max__ = vrijednost_Qs / output_povrsina
+                        omjer_Q_max__ = vrijednost_Qs / protok_puni
                         ' Design flow above 99 % of full-pipe capacity. The current size is turned
                         ' back into its nominal outside value where needed, raised by 1 mm and
                         ' made the new minimum, so the next selection moves past it. Example:
@@ -945,14 +943,14 @@ PONOVI:
                             GoTo PONOVI
                         End If
                     End If
-                    DataGridView1.Rows(r_D2).Cells(24).Value = output_povrsina_string
-                    DataGridView1.Rows(r_D2).Cells(25).Value = output_visina_string
+                    DataGridView1.Rows(r_D2).Cells(24).Value = protok_puni_string
+                    DataGridView1.Rows(r_D2).Cells(25).Value = brzina_puna_string
                     Dim vrijednost_Qs_ As Double
                     Dim vrijednost_Qmax_ As Double
                     Dim odnos_Q_QMAX As Double
                     Dim odnos_H_HMAX As Double
                     vrijednost_Qs_ = DataGridView1.Rows(r_D2).Cells(21).Value
-                    vrijednost_Qmax_ = output_povrsina
+                    vrijednost_Qmax_ = protok_puni
                     odnos_Q_QMAX = vrijednost_Qs_ / vrijednost_Qmax_
                     odnos_Q_QMAX = Math.Round(odnos_Q_QMAX, 5)
                     DataGridView1.Rows(r_D2).Cells(28).Value = odnos_Q_QMAX.ToString
@@ -1026,12 +1024,12 @@ PONOVI:
                     End If
                     stvarni_omjer_H_ = Math.Round(stvarni_omjer_H_, 3)
                     DataGridView1.Rows(r_D2).Cells(26).Value = stvarni_omjer_H_.ToString
-                    Dim stvarni_omjer_Q__ As Double
+                    Dim dubina_vode As Double
                     ' Water depth in mm is the fill ratio times the inside diameter. Example:
                     ' 0.505 · 300 = 151.5 mm.
-                    stvarni_omjer_Q__ = odnos_H_HMAX * promjer_ * 1000
-                    stvarni_omjer_Q__ = Math.Round(stvarni_omjer_Q__, 3)
-                    DataGridView1.Rows(r_D2).Cells(27).Value = stvarni_omjer_Q__.ToString
+                    dubina_vode = odnos_H_HMAX * promjer_ * 1000
+                    dubina_vode = Math.Round(dubina_vode, 3)
+                    DataGridView1.Rows(r_D2).Cells(27).Value = dubina_vode.ToString
                     '22.04.2016.
                     Dim vrijednost_Vs As Object
                     Dim pomocna_Vs As Double
@@ -1065,15 +1063,15 @@ PONOVI:
                     pomocna_Vs = gornja_vr_Q + (visinska_razlika_ * razlika_od_veliko_Q_HMAX_A_) / razlika_od_malo_Q_HMAX_A_
                     pomocna_Vs = Math.Round(pomocna_Vs, 5)
                     DataGridView1.Rows(r_D2).Cells(30).Value = pomocna_Vs.ToString
-                    Dim bruto_profil As Double
-                    Dim bruto_string As String
+                    Dim stvarna_brzina As Double
+                    Dim stvarna_brzina_string As String
                     ' Actual velocity in m/s is the velocity ratio times the rounded full-pipe
                     ' velocity. Example: 0.8 · 1.215 ≈ 0.972 m/s. The drawn table checks this
                     ' column against H_min_brzina and H_max_brzina.
-                    bruto_profil = pomocna_Vs * output_visina_
-                    bruto_profil = Math.Round(bruto_profil, 5)
-                    bruto_string = bruto_profil.ToString
-                    DataGridView1.Rows(r_D2).Cells(31).Value = bruto_string
+                    stvarna_brzina = pomocna_Vs * brzina_puna_
+                    stvarna_brzina = Math.Round(stvarna_brzina, 5)
+                    stvarna_brzina_string = stvarna_brzina.ToString
+                    DataGridView1.Rows(r_D2).Cells(31).Value = stvarna_brzina_string
                     ' An exact zero fill ratio shows zero velocity, whatever the velocity table
                     ' gives at its first point. The test is on text, and it matches the "0" that
                     ' ToString gives for 0.
@@ -1098,8 +1096,8 @@ PONOVI:
         Dim pad_ As Double
         Dim hrapavost_ As Double
         Dim promjer_ As Double
-        Dim visina_vodenog_stupca_u_cijevi_ As Double
-        Dim presjek_cijevi_ As Double
+        Dim brzina_puta_promjer_ As Double
+        Dim reynoldsov_broj_ As Double
         Dim Lambda_ As Double
         Dim formula_1_ As Double
         Dim formula_lijevog_dijela_ As Double
@@ -1126,11 +1124,11 @@ PONOVI:
         For k_ = 1 To 100
             If Math.Abs(delta_) > 0.00001 Then
                 sr_ = (l_ + u_) / 2
-                visina_vodenog_stupca_u_cijevi_ = sr_ * promjer_
-                presjek_cijevi_ = (visina_vodenog_stupca_u_cijevi_) * 1000000 / (1.31)
+                brzina_puta_promjer_ = sr_ * promjer_
+                reynoldsov_broj_ = (brzina_puta_promjer_) * 1000000 / (1.31)
                 Lambda_ = 19.62 * promjer_ * pad_ / (sr_ ^ 2)
                 formula_lijevog_dijela_ = 10 ^ (-1 / (2 * Math.Sqrt(Lambda_)))
-                formula_desnog_dijela_jedan_ = presjek_cijevi_ * Math.Sqrt(Lambda_)
+                formula_desnog_dijela_jedan_ = reynoldsov_broj_ * Math.Sqrt(Lambda_)
                 formula_desnog_dijela_dva_ = 2.51 / (formula_desnog_dijela_jedan_)
                 formula_desnog_dijela_3_ = hrapavost_ / (promjer_ * 3.71)
                 formula_desnog_dijela_ = formula_desnog_dijela_dva_ + formula_desnog_dijela_3_
@@ -1147,10 +1145,10 @@ PONOVI:
             Else
             End If
         Next k_
-        Dim output_visina_ As Double
-        output_visina_ = Math.Round(sr_, 4)
-        Dim output_povrsina As Double
-        output_povrsina = Math.Round(output_visina_ * (promjer_ ^ 2) * 3.14159 * 1000 / 4, 4)
+        Dim brzina_puna_ As Double
+        brzina_puna_ = Math.Round(sr_, 4)
+        Dim protok_puni As Double
+        protok_puni = Math.Round(brzina_puna_ * (promjer_ ^ 2) * 3.14159 * 1000 / 4, 4)
     End Sub
     ''' <summary>
     ''' Draws the grid into model space as sheets of 35 rows by 32 columns, starting at a point
@@ -1489,38 +1487,23 @@ PONOVI:
                         btr1.AppendEntity(myDBText_dist)
                         myt1.AddNewlyCreatedDBObject(myDBText_dist, True)
                     End If
-                    Dim kota2 As Object
-                    Dim kota21 As Point3d
                     ' Each column is 1.2 wide. After a column the origin moves to its right edge,
                     ' sljeme, so 32 columns take 38.4.
-                    kota2 = PolarPoint(tocka_profili, 0, 1.2)
-                    kota21 = DirectCast(kota2, Point3d)
-                    Dim sljeme As Point3d
-                    sljeme = kota21
+                    Dim sljeme As Point3d = PolarPoint(tocka_profili, kut0, 1.2)
                     novi_line = New Line(tocka_profili, sljeme)
                     novi_line.SetDatabaseDefaults(db1)
                     novi_line.Visible = True
                     btr1.AppendEntity(novi_line)
                     myt1.AddNewlyCreatedDBObject(novi_line, True)
-                    Dim kota As Object
-                    Dim kota1 As Point3d
                     ' 4.71238898 is 3π/2 radians (270°), the same downward direction the text
                     ' positions use.
-                    kota = PolarPoint(tocka_profili, 4.71238898, 1.65)
-                    kota1 = DirectCast(kota, Point3d)
-                    Dim nozica As Point3d
-                    nozica = kota1
+                    Dim nozica As Point3d = PolarPoint(tocka_profili, 4.71238898, 1.65)
                     novi_line = New Line(tocka_profili, nozica)
                     novi_line.SetDatabaseDefaults(db1)
                     novi_line.Visible = True
                     btr1.AppendEntity(novi_line)
                     myt1.AddNewlyCreatedDBObject(novi_line, True)
-                    Dim kota3 As Object
-                    Dim kota31 As Point3d
-                    kota3 = PolarPoint(sljeme, 4.71238898, 1.65)
-                    kota31 = DirectCast(kota3, Point3d)
-                    Dim nozica1 As Point3d
-                    nozica1 = kota31
+                    Dim nozica1 As Point3d = PolarPoint(sljeme, 4.71238898, 1.65)
                     novi_line = New Line(sljeme, nozica1)
                     novi_line.SetDatabaseDefaults(db1)
                     novi_line.Visible = True
@@ -1542,16 +1525,8 @@ PONOVI:
                         ve = v + f * 35 - 35
                         If ve > k Then
                         Else
-                            Dim tockar As Object
-                            Dim tockar1 As Point3d
-                            tockar = PolarPoint(tockat1_11, 4.71238898, 0.7)
-                            tockar1 = DirectCast(tockar, Point3d)
-                            tockalin1_1 = tockar1
-                            Dim tockar_ As Object
-                            Dim tockar1_ As Point3d
-                            tockar_ = PolarPoint(tockat1_12, 4.71238898, 0.7)
-                            tockar1_ = DirectCast(tockar_, Point3d)
-                            tockalin1_2 = tockar1_
+                            tockalin1_1 = PolarPoint(tockat1_11, 4.71238898, 0.7)
+                            tockalin1_2 = PolarPoint(tockat1_12, 4.71238898, 0.7)
                             novi_line = New Line(tockalin1_1, nozica1)
                             novi_line.SetDatabaseDefaults(db1)
                             novi_line.Visible = True
@@ -1577,8 +1552,8 @@ PONOVI:
                             If DataGridView1.Rows(ve).Cells(i).Value = Nothing Then
                                 GoTo PRESKOCI_TEXT
                             End If
-                            Dim gg As String
-                            gg = DataGridView1.Rows(ve).Cells(i).Value.ToString
+                            Dim tekst_celije As String
+                            tekst_celije = DataGridView1.Rows(ve).Cells(i).Value.ToString
                             Dim myDBText_22 As DBText = New DBText()
                             myDBText_22.SetDatabaseDefaults(db1)
                             myDBText_22.HorizontalMode = TextHorizontalMode.TextCenter
@@ -1587,7 +1562,7 @@ PONOVI:
                             myDBText_22.Rotation = 0
                             myDBText_22.Height = 0.2
                             myDBText_22.WidthFactor = 0.8
-                            myDBText_22.TextString = gg
+                            myDBText_22.TextString = tekst_celije
                             ' AutoCAD colour indices: 11 for marker rows, 3 (green) for the fill
                             ' percentage in column 26, and 1 (red) for velocities in column 31
                             ' outside the range H_min_brzina to H_max_brzina.
@@ -1616,29 +1591,20 @@ PRESKOCI_TEXT:
                     If i = 31 Then
                         tocka_profili = New Point3d(tocka_iskopa.X + 2.5 + 42 * f, tocka_iskopa.Y - 0.5, 0)
                         Dim kot_tokice_1 As Point3d
-                        Dim kot_tokice_2_string As Object
-                        Dim kot_tokice_2 As Point3d
                         kot_tokice_1 = New Point3d(tocka_iskopa.X + 42 * f - 42, tocka_iskopa.Y, 0)
-                        kot_tokice_2_string = PolarPoint(kot_tokice_1, 0 * 0, 42)
-                        kot_tokice_2 = DirectCast(kot_tokice_2_string, Point3d)
+                        Dim kot_tokice_2 As Point3d = PolarPoint(kot_tokice_1, kut0, 42)
                         novi_line = New Line(kot_tokice_1, kot_tokice_2)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
                         btr1.AppendEntity(novi_line)
                         myt1.AddNewlyCreatedDBObject(novi_line, True)
-                        Dim kot_tokice_3 As Object
-                        Dim kot_tokice_4 As Point3d
-                        kot_tokice_3 = PolarPoint(kot_tokice_1, 4.71238898, 29.7)
-                        kot_tokice_4 = DirectCast(kot_tokice_3, Point3d)
+                        Dim kot_tokice_4 As Point3d = PolarPoint(kot_tokice_1, 4.71238898, 29.7)
                         novi_line = New Line(kot_tokice_1, kot_tokice_4)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
                         btr1.AppendEntity(novi_line)
                         myt1.AddNewlyCreatedDBObject(novi_line, True)
-                        Dim kot_tokice_3_ As Object
-                        Dim kot_tokice_4_ As Point3d
-                        kot_tokice_3_ = PolarPoint(kot_tokice_4, 0 * 0, 42)
-                        kot_tokice_4_ = DirectCast(kot_tokice_3_, Point3d)
+                        Dim kot_tokice_4_ As Point3d = PolarPoint(kot_tokice_4, kut0, 42)
                         novi_line = New Line(kot_tokice_4_, kot_tokice_4)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
@@ -1652,28 +1618,19 @@ PRESKOCI_TEXT:
                         ' iscrtavanje vrijednosti oznake
                         Dim tocka_OZNAKE_pos As Point3d
                         tocka_OZNAKE_pos = New Point3d(kot_tokice_1.X + 2.5, kot_tokice_1.Y - 0.5, 0)
-                        Dim kot_tokice_5_string As Object
-                        Dim kot_tokice_5 As Point3d
-                        kot_tokice_5_string = PolarPoint(tocka_OZNAKE_pos, 0 * 0, 39)
-                        kot_tokice_5 = DirectCast(kot_tokice_5_string, Point3d)
+                        Dim kot_tokice_5 As Point3d = PolarPoint(tocka_OZNAKE_pos, kut0, 39)
                         novi_line = New Line(tocka_OZNAKE_pos, kot_tokice_5)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
                         btr1.AppendEntity(novi_line)
                         myt1.AddNewlyCreatedDBObject(novi_line, True)
-                        Dim kot_tokice_6_string As Object
-                        Dim kot_tokice_6 As Point3d
-                        kot_tokice_6_string = PolarPoint(tocka_OZNAKE_pos, 4.71238898, 28.7)
-                        kot_tokice_6 = DirectCast(kot_tokice_6_string, Point3d)
+                        Dim kot_tokice_6 As Point3d = PolarPoint(tocka_OZNAKE_pos, 4.71238898, 28.7)
                         novi_line = New Line(tocka_OZNAKE_pos, kot_tokice_6)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
                         btr1.AppendEntity(novi_line)
                         myt1.AddNewlyCreatedDBObject(novi_line, True)
-                        Dim kot_tokice_7_string As Object
-                        Dim kot_tokice_7 As Point3d
-                        kot_tokice_7_string = PolarPoint(kot_tokice_6, 0 * 0, 39)
-                        kot_tokice_7 = DirectCast(kot_tokice_7_string, Point3d)
+                        Dim kot_tokice_7 As Point3d = PolarPoint(kot_tokice_6, kut0, 39)
                         novi_line = New Line(kot_tokice_7, kot_tokice_6)
                         novi_line.SetDatabaseDefaults(db1)
                         novi_line.Visible = True
@@ -1684,10 +1641,7 @@ PRESKOCI_TEXT:
                         novi_line.Visible = True
                         btr1.AppendEntity(novi_line)
                         myt1.AddNewlyCreatedDBObject(novi_line, True)
-                        Dim kot_tokice_9_string As Object
-                        Dim kot_tokice_9 As Point3d
-                        kot_tokice_9_string = PolarPoint(kot_tokice_6, 0 * 0, 21)
-                        kot_tokice_9 = DirectCast(kot_tokice_9_string, Point3d)
+                        Dim kot_tokice_9 As Point3d = PolarPoint(kot_tokice_6, kut0, 21)
                         Dim mydBtext_2 As DBText = New DBText()
                         mydBtext_2.SetDatabaseDefaults(db1)
                         mydBtext_2.HorizontalMode = TextHorizontalMode.TextCenter
@@ -1698,10 +1652,7 @@ PRESKOCI_TEXT:
                         mydBtext_2.TextString = Lista_Prijevod_Hidraulika(231)
                         btr1.AppendEntity(mydBtext_2)
                         myt1.AddNewlyCreatedDBObject(mydBtext_2, True)
-                        Dim kot_tokice_8_string As Object
-                        Dim kot_tokice_8 As Point3d
-                        kot_tokice_8_string = PolarPoint(kot_tokice_6, 0 * 0, 38)
-                        kot_tokice_8 = DirectCast(kot_tokice_8_string, Point3d)
+                        Dim kot_tokice_8 As Point3d = PolarPoint(kot_tokice_6, kut0, 38)
                         Dim mydBtext_1 As DBText = New DBText()
                         mydBtext_1.SetDatabaseDefaults(db1)
                         mydBtext_1.HorizontalMode = TextHorizontalMode.TextRight
@@ -1713,10 +1664,7 @@ PRESKOCI_TEXT:
                         mydBtext_1.TextString = Lista_Prijevod_Hidraulika(232) & f.ToString & " / " & broj_zaglavlja.ToString
                         btr1.AppendEntity(mydBtext_1)
                         myt1.AddNewlyCreatedDBObject(mydBtext_1, True)
-                        Dim kot_tokice_10_string As Object
-                        Dim kot_tokice_10 As Point3d
-                        kot_tokice_10_string = PolarPoint(kot_tokice_6, 0 * 0, 1)
-                        kot_tokice_10 = DirectCast(kot_tokice_10_string, Point3d)
+                        Dim kot_tokice_10 As Point3d = PolarPoint(kot_tokice_6, kut0, 1)
                         Dim mydBtext_3 As DBText = New DBText()
                         mydBtext_3.SetDatabaseDefaults(db1)
                         mydBtext_3.HorizontalMode = TextHorizontalMode.TextLeft
@@ -1845,9 +1793,9 @@ PRESKOCI_TEXT:
                         End If
                         ' Entry 0 of the buffer is the application name, so FC = 1 is the first
                         ' stored value.
-                        Dim fa As ResultBufferEnumerator = rb_test.GetEnumerator()
-                        While fa.MoveNext()
-                            Dim TV1 As TypedValue = fa.Current
+                        Dim xdata_stavke As ResultBufferEnumerator = rb_test.GetEnumerator()
+                        While xdata_stavke.MoveNext()
+                            Dim TV1 As TypedValue = xdata_stavke.Current
                             If FC = 1 Then s2_1 = TV1.Value.ToString
                             If FC = 2 Then s3_1 = TV1.Value.ToString
                             If FC = 3 Then s4_1 = TV1.Value.ToString
@@ -1996,8 +1944,7 @@ PRESKOCI_TEXT:
                                         rezultati_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, s29_1), 28)
                                         rezultati_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, Lista_debljina_stjenke_f2(k_)), 29)
                                         rezultati_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, Lista_ID_OD_cijevi_f2(k_)), 30)
-                                        Dim rezultatBuffer_myPolyline_1 As ResultBuffer = New ResultBuffer(rezultati_1)
-                                        link.XData = rezultatBuffer_myPolyline_1
+                                        link.XData = New ResultBuffer(rezultati_1)
                                         Dim raTable_test_1 As RegAppTable = myt_test.GetObject(db9.RegAppTableId, OpenMode.ForRead)
                                         ' An application name must be registered before XData can
                                         ' be attached under it, so the pipe identifier is added to
@@ -2012,12 +1959,11 @@ PRESKOCI_TEXT:
                                         Dim dvalues_1(1) As TypedValue
                                         dvalues_1.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, s2_1), 0)
                                         dvalues_1.SetValue(New TypedValue(DxfCode.ExtendedDataAsciiString, s2_1), 1)
-                                        Dim rbHandle_1 As New ResultBuffer(dvalues_1)
                                         ' Assigning XData replaces only the data of the
                                         ' applications named in the buffer. This second assignment
                                         ' therefore adds the identifier-named entry without
                                         ' removing the "ElneVo" data set just above.
-                                        link.XData = rbHandle_1
+                                        link.XData = New ResultBuffer(dvalues_1)
                                         PROMJENA_DIMENZIJE_CIJEVI_U_UZDUZNOM_PRESJEKU(s2_1, link.Layer, s6_1, Lista_ID_OD_cijevi_f2(k_), Lista_debljina_stjenke_f2(k_))
                                     End If
                                 End If
@@ -2071,9 +2017,9 @@ PRESKOCI_TEXT:
                         Exit Sub
                     End If
 
-                    Dim fa As ResultBufferEnumerator = rb_test.GetEnumerator()
-                    While fa.MoveNext()
-                        Dim TV1 As TypedValue = fa.Current
+                    Dim xdata_stavke As ResultBufferEnumerator = rb_test.GetEnumerator()
+                    While xdata_stavke.MoveNext()
+                        Dim TV1 As TypedValue = xdata_stavke.Current
                         If kg = 1 Then s2_1 = TV1.Value.ToString
                         If kg = 2 Then s3_1 = TV1.Value.ToString
                         If kg = 3 Then s4_1 = TV1.Value.ToString
@@ -2186,7 +2132,7 @@ PRESKOCI_TEXT:
                                             Dim dbtekst_parametar As DBText = CType(nastavak_test, DBText)
                                             ' The label shows the nominal diameter in the same
                                             ' form as the XData written above.
-                                            dbtekst_parametar.TextString = "DN" & s6_1.ToString
+                                            dbtekst_parametar.TextString = "DN" & s6_1
                                         End If
                                     End If
                                 End If
@@ -2250,7 +2196,7 @@ PRESKOCI_TEXT:
         ' working area and a 1536 × 576 form give an offset of (192, 232). If no monitor matches,
         ' the designer's CenterParent position stays.
         For Each u_1 In Screen.AllScreens
-            If u_1.DeviceName.ToString = screen_device Then
+            If u_1.DeviceName = screen_device Then
                 Me.StartPosition = FormStartPosition.Manual
                 Dim posY = CInt((u_1.WorkingArea.Height / 2 - Me.Height / 2))
                 Dim posX = CInt((u_1.WorkingArea.Width / 2 - Me.Width / 2))
