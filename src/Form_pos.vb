@@ -702,7 +702,7 @@ Public Class Form_pos
         ' Centres the dialog on the screen whose device name matches screen_device. If no screen
         ' matches, the location is left unchanged.
         For Each scr As Screen In Screen.AllScreens
-            If scr.DeviceName.ToString = Module1_h.screen_device Then
+            If scr.DeviceName = Module1_h.screen_device Then
                 Me.StartPosition = FormStartPosition.Manual
                 ' The result is a Double and Point takes it converted to Integer. For example, a
                 ' working area 1040 high and a form 600 high give y = 520 - 300 = 220.
