@@ -1,6 +1,6 @@
 Imports PriviTra
 
-''' <summary>Jobs 1 and 2: the command as AutoCAD runs it, and step 1.</summary>
+''' <summary>The command as AutoCAD runs it, and step 1.</summary>
 Public Class KomandaTests
 
     ''' <summary>Runs the HIDRAULIKA command, found by its CommandMethod name as the loader finds it.</summary>

@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports PriviTra
 
-''' <summary>Job 3: step 2 read from the drawing by puni_formu1.</summary>
+''' <summary>Step 2 read from the drawing by puni_formu1.</summary>
 Public Class KorakDvaTests
 
     <Fact>
@@ -77,8 +77,8 @@ Public Class KorakDvaTests
         Return ModelSpace().OfType(Of Polyline)().Where(Function(p) p.GetXDataForApplication("ElneVo_DIONICA") IsNot Nothing).ToList()
     End Function
 
-    ''' <summary>Job 4: choosing a pipe marks it, and only it, in the drawing; choosing another
-    ''' channel and going back remove the marker.</summary>
+    ''' <summary>Choosing a pipe marks it, and only it, in the drawing; choosing another channel
+    ''' and going back remove the marker.</summary>
     <Fact>
     Sub OdabirCijevi_OznacavaSamoNju()
         DvaKanala()
@@ -104,7 +104,7 @@ Public Class KorakDvaTests
         Module1_h.frm_HP.Hide()
     End Sub
 
-    ''' <summary>Job 5: surface values saved for a pipe come back from its XData.</summary>
+    ''' <summary>Surface values saved for a pipe come back from its XData.</summary>
     <Fact>
     Sub SpremanjePovrsina_VracaSeIzXDataCijevi()
         DvaKanala()

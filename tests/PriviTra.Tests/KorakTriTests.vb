@@ -32,7 +32,7 @@ Public Class KorakTriTests
     ' 4 Kanal_1 C1 (RO-1 – RO-2), 5 its total. Areas: C1 2 ha, C2 and C3 1 ha each, 4 ha in all.
     Const C3 = 0, C2 = 3, C1 = 4
 
-    ''' <summary>Job 6, population mode (1000 inhabitants, 180 l/st/dan, 20 % extraneous water,
+    ''' <summary>The table in population mode (1000 inhabitants, 180 l/st/dan, 20 % extraneous water,
     ''' computed peak coefficient 11.5 / 1000^0.2 = 2.8887), figures worked out by hand.</summary>
     <Fact>
     Sub Tablica_BrojStanovnika_RacunaStupce()
@@ -67,7 +67,7 @@ Public Class KorakTriTests
         End Try
     End Sub
 
-    ''' <summary>Job 6, density mode (40 st/ha) with extraneous water per hectare (0.05 l/s/ha).</summary>
+    ''' <summary>The table in density mode (40 st/ha) with extraneous water per hectare (0.05 l/s/ha).</summary>
     <Fact>
     Sub Tablica_GustocaNaseljenosti_RacunaStupce()
         DvaKanala()
@@ -149,7 +149,7 @@ Public Class KorakTriTests
         End Try
     End Sub
 
-    ''' <summary>Job 7: the table drawn at a point typed on the command line.</summary>
+    ''' <summary>The table drawn at a point typed on the command line.</summary>
     <Fact>
     Sub Button2_CrtaTablicuUTocki()
         DvaKanala()
@@ -185,7 +185,7 @@ Public Class KorakTriTests
         Return l
     End Function
 
-    ''' <summary>Job 8: the sized profiles written back to the pipe, its label and its long section.</summary>
+    ''' <summary>The sized profiles written back to the pipe, its label and its long section.</summary>
     <Fact>
     Sub Button3_ZapisujeProfileUCrtez()
         DvaKanala()

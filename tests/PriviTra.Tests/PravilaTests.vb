@@ -28,7 +28,7 @@ Public Class PravilaTests
         Assert.Equal(ocekivano.ToString(), Module1_h.vrati_debljinu_stjenke_cijevi(profil, materijal, dnId))
     End Sub
 
-    ''' <summary>Job 9: no key is plugged in here, so both checks answer "not a user".</summary>
+    ''' <summary>No key is plugged in here, so both checks answer "not a user".</summary>
     <Fact>
     Sub LicencaBezKljuca_NijeKorisnik()
         Assert.Equal("KoRiSnIki", USB_Serial2.USBinformacija("1234ABCD"))
