@@ -237,13 +237,7 @@ Public Class Form2
                                         ' therefore gets the same value. Example: N = 5000 gives
                                         ' 5000^0.2 ≈ 5.493 and a coefficient of about 2.094.
                                         If koeficijent_neravnomjernosti_ident = 1 Then
-                                            Dim s1 As Double
-                                            Dim s2 As Double
-                                            Dim s3 As Double
-                                            s1 = 0.2
-                                            s2 = H_BROJ_STANOVNIKA
-                                            s3 = s2 ^ s1
-                                            KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 11.5 / (s3)
+                                            KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 11.5 / (H_BROJ_STANOVNIKA ^ 0.2)
                                             KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = Math.Round(KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA, 4)
                                         Else
                                             KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = koeficijent_neravnomjernosti
@@ -256,11 +250,8 @@ Public Class Form2
                                         ' and 200 l per day give Qs ≈ 4.63 l/s and a coefficient
                                         ' of about 2.662.
                                         If koeficijent_neravnomjernosti_ident = 1 Then
-                                            Dim s1 As Double
-                                            Dim s2 As Double
-                                            s1 = H_GUSTOCA_ST * suma_Q * H_SPEC_POTROSNJA / 86400
-                                            s2 = Math.Sqrt(s1)
-                                            KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 1.5 + (2.5 / (s2))
+                                            Dim srednji_protok_mreze As Double = H_GUSTOCA_ST * suma_Q * H_SPEC_POTROSNJA / 86400
+                                            KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 1.5 + (2.5 / Math.Sqrt(srednji_protok_mreze))
                                             KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = Math.Round(KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA, 4)
                                         Else
                                             KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = koeficijent_neravnomjernosti
@@ -462,13 +453,7 @@ Public Class Form2
                                         KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 0
                                         If BROJ_STAN_IDENT = 1 Then
                                             If koeficijent_neravnomjernosti_ident = 1 Then
-                                                Dim s1 As Double
-                                                Dim s2 As Double
-                                                Dim s3 As Double
-                                                s1 = 0.2
-                                                s2 = H_BROJ_STANOVNIKA
-                                                s3 = s2 ^ s1
-                                                KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 11.5 / (s3)
+                                                KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 11.5 / (H_BROJ_STANOVNIKA ^ 0.2)
                                                 KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = Math.Round(KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA, 4)
                                             Else
                                                 KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = koeficijent_neravnomjernosti
@@ -476,11 +461,8 @@ Public Class Form2
                                             DataGridView1.Rows(i).Cells(7).Value = KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA.ToString
                                         Else
                                             If koeficijent_neravnomjernosti_ident = 1 Then
-                                                Dim s1 As Double
-                                                Dim s2 As Double
-                                                s1 = H_GUSTOCA_ST * suma_Q * H_SPEC_POTROSNJA / 86400
-                                                s2 = Math.Sqrt(s1)
-                                                KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 1.5 + (2.5 / (s2))
+                                                Dim srednji_protok_mreze As Double = H_GUSTOCA_ST * suma_Q * H_SPEC_POTROSNJA / 86400
+                                                KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = 1.5 + (2.5 / Math.Sqrt(srednji_protok_mreze))
                                                 KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = Math.Round(KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA, 4)
                                             Else
                                                 KOEFICIJENT_NERAVNOMJERNOSTI_STANOVNISTVA = koeficijent_neravnomjernosti
